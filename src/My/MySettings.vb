@@ -1,0 +1,10 @@
+Option Strict Off
+Option Explicit On
+
+
+Namespace My
+    
+    Partial Friend NotInheritable Class MySettings
+
+    End Class
+End Namespace

@@ -1,0 +1,56 @@
+Partial Class frmmain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents linkNotice As LinkLabel
+    Friend WithEvents btnShareTwitter As Button
+    Friend WithEvents labGeneralAttention As Label
+    Friend WithEvents LinkLabel3 As LinkLabel
+    Friend WithEvents labOfficialTwitter As Label
+    Friend WithEvents PictureBox1 As PictureBox
+    Friend WithEvents chkHideIcons As CheckBox
+    Friend WithEvents UpdateTickerToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents tabTicker As TabPage
+    Friend WithEvents btnRequestForMore As Button
+    Friend WithEvents btnRemoveFromTicker As Button
+    Friend WithEvents picCoin As PictureBox
+    Friend WithEvents picExc As PictureBox
+    Friend WithEvents labExcName As LinkLabel
+    Friend WithEvents labCoinName As Label
+    Friend WithEvents boxTemplate As GroupBox
+    Friend WithEvents labTemplateMessage As Label
+    Friend WithEvents labTemplate As Label
+    Friend WithEvents cboskin As ComboBox
+    Friend WithEvents labTemplateMessage_Box As Label
+    Friend WithEvents labTemplate_box As Label
+    Friend WithEvents cboskin_box As ComboBox
+    Friend WithEvents chkBarWidget As CheckBox
+    Friend WithEvents listTicker As ListViewEx
+    Friend WithEvents colTickerName As ColumnHeader
+    Friend WithEvents colTickerExchange As ColumnHeader
+    Friend WithEvents colTickerDesc As ColumnHeader
+    Friend WithEvents colTickerSymbol As ColumnHeader
+    Friend WithEvents colTickerBase As ColumnHeader
+    Friend WithEvents colTickerQuote As ColumnHeader
+    Friend WithEvents btnTickerUp As Button
+    Friend WithEvents btnTickerDown As Button
+    Friend WithEvents chkBoxWidget As CheckBox
+    Friend WithEvents chkBoxWidgetTopmost As CheckBox
+    Friend WithEvents cboPortfolio As ComboBox
+    Friend WithEvents labPortfolio As Label
+    Friend WithEvents btnAddPortfolio As Button
+    Friend WithEvents btnDeletePortfolio As Button
+    Friend WithEvents panDialogAddPortfolio As Panel
+    Friend WithEvents labDlgAddPortfolio As Label
+    Friend WithEvents txtNewPortfolioName As TextBox
+    Friend WithEvents btnAddPortfolioDone As Button
+    Friend WithEvents btnCancelAddPortfolio As Button
+    Friend WithEvents btnForceContentUpdate As Button
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents btnAddCrypto As Button
+    Friend WithEvents wbaTools As ToolStrip
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents wbaBtnFront As ToolStripButton
+    Friend WithEvents wbaBtnRefresh As ToolStripButton
+    Friend WithEvents wbaBtnBack As ToolStripButton
+    Friend WithEvents panBlank1 As Panel
+End Class
