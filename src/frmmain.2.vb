@@ -108,7 +108,6 @@ Partial Public Class frmmain
         Application.DoEvents()
     End Sub
 
-    Delegate Sub setStatusProgressCallBack(ByVal val As Double)
 
     ''' <summary>
     ''' A value of 0 or less hides the bar; anything higher shows it on a 0-100 scale, truncated, so

@@ -1,0 +1,4 @@
+' SKELETON (issue 11): replace with the real form.
+Public Class frmpro
+    Inherits Form
+End Class

@@ -1,0 +1,6 @@
+' SKELETON (issue 11): replace with the stand-in.
+Public Class LicenceStub
+    Public Shared Function Answer(path As String, query As Specialized.NameValueCollection, body As String) As StubResponse
+        Return New StubResponse(404, "not found", "text/plain")
+    End Function
+End Class
