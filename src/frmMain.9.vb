@@ -27,7 +27,7 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub SortTickerListOnRequest()
+    Private Sub SortTickerListOnRequest() Handles btnSort.Click
         If MsgBoxResult.Ok = MsgBox(modLanguage.getLang("MsgSortRearrangeQuestion", "This will rearrange the portfolio list items permanently."), MsgBoxStyle.OkCancel Or MsgBoxStyle.Question) Then
             listTickerColumnSorter.SortColumn = 0
             listTickerColumnSorter.SortingOrder = System.Windows.Forms.SortOrder.Ascending

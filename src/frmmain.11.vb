@@ -7,7 +7,7 @@ Partial Public Class frmmain
 
     Public Delegate Sub setStatusProgressCallBack(ByVal val As Double)
     Public Delegate Function MonitorEnumDelegate(hMonitor As IntPtr, hdcMonitor As IntPtr, ByRef lprcMonitor As RECT, dwData As IntPtr) As Boolean
-    Private Async Sub cboInterval_SelectedIndexChangedAsync(sender As Object, e As EventArgs)
+    Private Async Sub cboInterval_SelectedIndexChangedAsync(sender As Object, e As EventArgs) Handles cboInterval.SelectedIndexChanged
         ' Changes raised while the form is still filling its controls are ignored.
         If inInitializing Then Exit Sub
         setPref("refresh_interval", cboInterval.Text)
@@ -20,7 +20,7 @@ Partial Public Class frmmain
             Await generateTicker(False)
         End If
     End Sub
-    Private Async Sub tmrTick_TickAsync(sender As Object, e As EventArgs)
+    Private Async Sub tmrTick_TickAsync(sender As Object, e As EventArgs) Handles tmrTick.Tick
         Try
             timeTick += 1
             ' The reload fires when the tick count reaches the interval. The count resets even if

@@ -29,7 +29,7 @@ Partial Public Class frmmain
         End
     End Sub
 
-    Private Sub chkAutoLaunch_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkAutoLaunch_CheckedChanged(sender As Object, e As EventArgs) Handles chkAutoLaunch.CheckedChanged
         Try
             If chkAutoLaunch.Checked Then
                 Dim wsh As New IWshRuntimeLibrary.WshShell ' need to be added a reference.
@@ -74,7 +74,7 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub chkComma_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkComma_CheckedChanged(sender As Object, e As EventArgs) Handles chkComma.CheckedChanged
         If chkComma.Checked Then
             Call setPref("localnumber", "yes")
         Else
@@ -82,7 +82,7 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub chkSatoshi_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkSatoshi_CheckedChanged(sender As Object, e As EventArgs) Handles chkSatoshi.CheckedChanged
         If chkSatoshi.Checked Then
             Call setPref("convert_to_satoshi", "yes")
         Else
@@ -123,7 +123,7 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub chkConditional_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkConditional_CheckedChanged(sender As Object, e As EventArgs) Handles chkConditional.CheckedChanged
         If chkConditional.Checked Then
             Call setPref("conditional_enabled", "yes")
             listCond.Enabled = True
@@ -139,7 +139,7 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub btnCondMake_Click(sender As Object, e As EventArgs)
+    Private Sub btnCondMake_Click(sender As Object, e As EventArgs) Handles btnCondMake.Click
         If listCoinCond.SelectedIndices.Count > 0 Then
             If isPRO() <> "valid" Then
                 ' Without a valid PRO status, at most one conditional may exist.
@@ -258,7 +258,7 @@ Partial Public Class frmmain
         Call saveCondData()
     End Sub
 
-    Private Sub btnRemoveCond_Click(sender As Object, e As EventArgs)
+    Private Sub btnRemoveCond_Click(sender As Object, e As EventArgs) Handles btnRemoveCond.Click
         If listCond.SelectedItems.Count > 0 Then
             If MsgBox(Replace(getLang("MsgDelete", "Delete " & listCond.SelectedItems.Item(0).Text & " : " & listCond.SelectedItems.Item(0).SubItems(1).Text & "?"), "%s", listCond.SelectedItems.Item(0).SubItems(2).Text), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 For Each eachLv As ListViewItem In listCond.SelectedItems
@@ -328,7 +328,7 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub listCoinCond_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub listCoinCond_SelectedIndexChanged(sender As Object, e As EventArgs) Handles listCoinCond.SelectedIndexChanged
         If listCoinCond.SelectedItems.Count > 0 Then
             Dim curID = listCoinCond.SelectedItems.Item(0).Tag.ToString()
             Dim sp = Split(curID, "|")
@@ -378,11 +378,11 @@ Partial Public Class frmmain
         newForm.setMsg(msg)
     End Sub
 
-    Private Sub PreferenceToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PreferenceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PreferenceToolStripMenuItem.Click
         Call Me.Show()
     End Sub
 
-    Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
         If MsgBox(getLang("MsgExitProgram", "Do you want to exit AlsaLor?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, getLang("TextExit", "Exit")) = MsgBoxResult.Yes Then
             tryToExit = True
             Call Me.Close()
@@ -390,11 +390,11 @@ Partial Public Class frmmain
 
     End Sub
 
-    Private Sub btnApply_Click(sender As Object, e As EventArgs)
+    Private Sub btnApply_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         Call Me.Hide()
     End Sub
 
-    Private Sub tabControl_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub tabControl_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tabControl.SelectedIndexChanged
         If tabControl.SelectedTab Is tabConditional Then
             ' Rebuilt every time the tab is opened, from clones of the ticker rows in the same
             ' order, without separators.
@@ -407,7 +407,7 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnCheckUpdate.Click
         btnCheckUpdate.Enabled = False
         Call checkUpdateAsync(2)
         ' Str gives a leading space for positive numbers (" 3"); Val reads that back, so the
@@ -424,13 +424,13 @@ Partial Public Class frmmain
         Call frmbrowser.goURL("https://www.tickerapp.example/request")
     End Sub
 
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs)
+    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles btnMoreTemplates.Click
         On Error Resume Next
         Call frmbrowser.Show()
         Call frmbrowser.goURL("https://www.tickerapp.example/templates")
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles btnRequestForMore2.Click
         'Visit the page for the most requested cryptocurrency to be added.
 
         Call frmbrowser.Show()
@@ -438,7 +438,7 @@ Partial Public Class frmmain
     End Sub
 
 
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         On Error Resume Next
         Call Process.Start("https://www.tickerapp.example")
     End Sub
@@ -452,7 +452,7 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub cboLang_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboLang_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboLang.SelectedIndexChanged
         If inInitializing Then Exit Sub
         If cboLang.SelectedIndex >= 0 Then
             ' Index 0 stores an empty language preference.
@@ -466,11 +466,11 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub trayMenu_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub trayMenu_DoubleClick(sender As Object, e As EventArgs) Handles trayMenu.DoubleClick
         Call Me.Show()
     End Sub
 
-    Private Sub listCond_ItemChecked(sender As Object, e As ItemCheckedEventArgs)
+    Private Sub listCond_ItemChecked(sender As Object, e As ItemCheckedEventArgs) Handles listCond.ItemChecked
         If isPRO() <> "valid" Then
             For i = 0 To listCond.Items.Count - 1
                 ' Without PRO, only the first conditional may stay checked. Unchecking raises
@@ -485,16 +485,16 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         On Error Resume Next
         Process.Start("mailto:support@tickerapp.example")
     End Sub
 
-    Private Sub btnBuy_Click(sender As Object, e As EventArgs)
+    Private Sub btnBuy_Click(sender As Object, e As EventArgs) Handles btnPro1.Click
         Call frmpro.Show()
     End Sub
 
-    Private Sub btnReportBug_Click(sender As Object, e As EventArgs)
+    Private Sub btnReportBug_Click(sender As Object, e As EventArgs) Handles btnReportBug.Click
         On Error Resume Next
         Dim newBrowser As New frmbrowser
         newBrowser.Show()

@@ -399,7 +399,7 @@ ErrorHandler:
     Private Sub btnSeparator_Click(sender As Object, e As EventArgs) Handles btnSeparator.Click
         SeparatorAddToTicker()
     End Sub
-    Private Sub chkMuteBeep_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkMuteBeep_CheckedChanged(sender As Object, e As EventArgs) Handles chkMuteBeep.CheckedChanged
         If chkMuteBeep.Checked = True Then
             setPref("mute_beep", "yes")
         Else

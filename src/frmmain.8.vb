@@ -130,14 +130,14 @@ Partial Public Class frmmain
         setPref("log_count_backupnowbutton", Str(Val(getPref("log_count_backupnowbutton", "0")) + 1))
     End Sub
 
-    Private Sub linkLanguageContribute_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub linkLanguageContribute_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles linkLanguageContribute.LinkClicked
         On Error Resume Next
         Dim f As New frmbrowser
         f.Show()
         f.goURL("https://tickerbar.example/inapp_translation.php")
     End Sub
 
-    Private Sub linkShareTemplate_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub linkShareTemplate_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles linkShareTemplate.LinkClicked
         On Error Resume Next
         Dim f As New frmbrowser
         f.Show()
@@ -235,7 +235,7 @@ Partial Public Class frmmain
         setStatusCode("StatBackupDone", "Backup data done.")
     End Sub
 
-    Private Sub btnSetAlias_Click(sender As Object, e As EventArgs)
+    Private Sub btnSetAlias_Click(sender As Object, e As EventArgs) Handles btnSetAlias.Click
         If listTicker.SelectedItems.Count = 1 Then
             Dim targetCoinName As String = listTicker.SelectedItems(0).Text
             ' An existing alias makes this button offer removal instead of editing.
@@ -367,11 +367,11 @@ skipLine:
 
     End Sub
 
-    Private Sub btnCancelSetAlias_Click(sender As Object, e As EventArgs)
+    Private Sub btnCancelSetAlias_Click(sender As Object, e As EventArgs) Handles btnCancelSetAlias.Click
         panDialogSetAlias.Visible = False
     End Sub
 
-    Private Sub btnSetAliasDone_Click(sender As Object, e As EventArgs)
+    Private Sub btnSetAliasDone_Click(sender As Object, e As EventArgs) Handles btnSetAliasDone.Click
         On Error Resume Next
         If txtNewAlias.Tag <> "" AndAlso txtNewAlias.Text <> "" Then
             editAlias(txtNewAlias.Text, txtNewAlias.Tag)
@@ -384,7 +384,7 @@ skipLine:
 
     End Sub
 
-    Private Sub panDialogSetAlias_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub panDialogSetAlias_Paint(sender As Object, e As PaintEventArgs) Handles panDialogSetAlias.Paint
         ControlPaint.DrawBorder3D(e.Graphics, sender.ClientRectangle, Border3DStyle.Raised)
     End Sub
 
@@ -392,27 +392,27 @@ skipLine:
         ControlPaint.DrawBorder3D(e.Graphics, sender.ClientRectangle, Border3DStyle.Raised)
     End Sub
 
-    Private Sub btnSupplement_Click(sender As Object, e As EventArgs)
+    Private Sub btnSupplement_Click(sender As Object, e As EventArgs) Handles btnSupplement.Click
         On Error Resume Next
         Process.Start("https://tickerbar.example/documentation#Supplement")
     End Sub
 
-    Private Sub btnCustomExchanges_Click(sender As Object, e As EventArgs)
+    Private Sub btnCustomExchanges_Click(sender As Object, e As EventArgs) Handles btnCustomExchanges.Click
         On Error Resume Next
         Process.Start("https://tickerbar.example/documentation#CustomExchanges")
     End Sub
 
-    Private Sub btnCustomIcons_Click(sender As Object, e As EventArgs)
+    Private Sub btnCustomIcons_Click(sender As Object, e As EventArgs) Handles btnCustomIcons.Click
         On Error Resume Next
         Process.Start("https://tickerbar.example/documentation#CustomIcons")
     End Sub
 
-    Private Sub btnIgnoreExchange_Click(sender As Object, e As EventArgs)
+    Private Sub btnIgnoreExchange_Click(sender As Object, e As EventArgs) Handles btnIgnoreExchange.Click
         On Error Resume Next
         Process.Start("https://tickerbar.example/documentation#IgnoreExchanges")
     End Sub
 
-    Private Sub btnChangeAlarmSound_Click(sender As Object, e As EventArgs)
+    Private Sub btnChangeAlarmSound_Click(sender As Object, e As EventArgs) Handles btnChangeAlarmSounds.Click
         On Error Resume Next
         Process.Start("https://tickerbar.example/documentation#ChangeAlarmSounds")
     End Sub
@@ -443,7 +443,7 @@ skipLine:
         Return GetTruncated(fromValue.ToString)
     End Function
 
-    Private Sub chkExpandBar_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkExpandBar_CheckedChanged(sender As Object, e As EventArgs) Handles chkExpandBar.CheckedChanged
         If chkExpandBar.Checked Then
             setPref("expandbar", "yes")
             global_ini_expandbar = True
@@ -462,7 +462,7 @@ skipLine:
         End If
     End Sub
 
-    Private Sub chkShowSummary_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkShowSummary_CheckedChanged(sender As Object, e As EventArgs) Handles chkShowSummary.CheckedChanged
         If chkShowSummary.Checked Then
             setPref("showsummary", "yes")
         Else
@@ -470,7 +470,7 @@ skipLine:
         End If
     End Sub
 
-    Private Sub tmrAD_Tick(sender As Object, e As EventArgs)
+    Private Sub tmrAD_Tick(sender As Object, e As EventArgs) Handles tmrAD.Tick
         On Error Resume Next
         ' The page refreshes only while this window is active, visible and not minimized.
         If panAd.Visible AndAlso (Form.ActiveForm Is Me) AndAlso Me.Visible AndAlso Me.WindowState <> FormWindowState.Minimized Then
@@ -484,22 +484,22 @@ skipLine:
         hc.GetStringAsync("https://tickerbar.example/api/_alive.php?bver=" & 41 & "&ispro=" & isPRO())
     End Sub
 
-    Private Sub btnCoinGeckoLink_Click(sender As Object, e As EventArgs)
+    Private Sub btnCoinGeckoLink_Click(sender As Object, e As EventArgs) Handles btnCoinGeckoLink.Click
         On Error Resume Next
         Process.Start("https://coingecko.com/")
     End Sub
 
-    Private Sub btnGoBinance_Click(sender As Object, e As EventArgs)
+    Private Sub btnGoBinance_Click(sender As Object, e As EventArgs) Handles btnGoBinance.Click
         On Error Resume Next
         Process.Start("https://www.binance.com/?ref=REFERRAL_ID")
     End Sub
 
-    Private Sub btnGoBinanceF_Click(sender As Object, e As EventArgs)
+    Private Sub btnGoBinanceF_Click(sender As Object, e As EventArgs) Handles btnGoBinanceF.Click
         On Error Resume Next
         Process.Start("https://www.binance.com/en/futures/ref/REFERRAL_ID")
     End Sub
 
-    Private Sub btnTrade_Click(sender As Object, e As EventArgs)
+    Private Sub btnTrade_Click(sender As Object, e As EventArgs) Handles btnTrade.Click
         On Error Resume Next
         ' The tag is URL-encoded before it is appended to the trade URL prefix.
         Process.Start(params_tradeurl_prefix & WebUtility.UrlEncode(btnTrade.Tag.ToString))
