@@ -1,4 +1,6 @@
-' SKELETON (issue 11): replace with the stand-in.
+' Stand-in for the COM library IWshRuntimeLibrary (Windows Script Host), which is not here: only
+' what chkAutoLaunch_CheckedChanged calls. Save writes a launcher at the shortcut's path: a shell
+' script that starts the target with mono.
 Namespace IWshRuntimeLibrary
     Public Interface IWshShortcut
         Property TargetPath As String
@@ -7,7 +9,17 @@ Namespace IWshRuntimeLibrary
 
     Public Class WshShell
         Public Function CreateShortcut(path As String) As Object
-            Throw New NotImplementedException()
+            Return New WshShortcut With {.FullName = path}
         End Function
+    End Class
+
+    Public Class WshShortcut
+        Implements IWshShortcut
+        Public FullName As String
+        Public Property TargetPath As String Implements IWshShortcut.TargetPath
+
+        Public Sub Save() Implements IWshShortcut.Save
+            File.WriteAllText(FullName, "#!/bin/sh" & vbLf & "exec mono """ & TargetPath & """ ""$@""" & vbLf)
+        End Sub
     End Class
 End Namespace
