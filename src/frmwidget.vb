@@ -47,6 +47,8 @@ Public Class frmwidget
     End Sub
 
     Private Sub showLastRequest()
+        ' The box page is zoomed as cboZoomBox says (preference zoomfactor_box, percent).
+        webView.ZoomFactor = Val(getPref("zoomfactor_box", "100")) / 100
         If webView.CoreWebView2 Is Nothing OrElse lastRequest Is Nothing Then Exit Sub
         If lastRequestIsHtml Then
             webView.CoreWebView2.NavigateToString(lastRequest)
