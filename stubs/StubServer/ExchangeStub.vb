@@ -5,8 +5,9 @@
 '   GET  batch/tickers                  every market (batch GET of all symbols)
 '   GET  multi/ticker?markets=A,B       the listed markets (delimiter-joined symbol list)
 '   POST post/info {"coin":"BTCUSD"}    the market the body names, price in 1e-8 units
-' The answers come from the price table data/prices.txt (stubs/prices.txt); every request moves
-' the asked prices by up to 0.5% so cycles differ. An unknown symbol gets 404 (400 for POST).
+' The answers come from the price table data/prices.txt (stubs/prices.txt); every request puts
+' the asked prices somewhere within 0.5% of the table price, so cycles differ. An unknown
+' symbol gets 404 (400 for POST).
 Imports System.Globalization
 Imports Newtonsoft.Json.Linq
 
@@ -54,10 +55,10 @@ Public Class ExchangeStub
         Next
     End Sub
 
-    ''' <summary>Moves a market's price by up to 0.5% either way and adds a little volume.</summary>
+    ''' <summary>Sets a market's price up to 0.5% either way of its table price and adds a little volume.</summary>
     Private Shared Function Move(symbol As String) As Market
         Dim m = markets(symbol)
-        m.Last = Math.Round(m.Last * CDec(1 + (rnd.NextDouble() - 0.5) / 100), If(m.Open >= 1, 2, 8))
+        m.Last = Math.Round(m.Open * CDec(1 + (rnd.NextDouble() - 0.5) / 100), If(m.Open >= 1, 2, 8))
         m.High = Math.Max(m.High, m.Last)
         m.Low = Math.Min(m.Low, m.Last)
         m.Volume = Math.Round(m.Volume * CDec(1 + rnd.NextDouble() / 1000), 4)
