@@ -84,7 +84,7 @@ Partial Public Class frmmain
             End If
         Next
 
-        labTotalBalance.Text = getLang("TextTotalBalance", "Total Estimated Balance") & " : " & formatted(grandTotal) & " " & thisCurrency
+        labTotalBalance.Text = getLang("labTotalBalance", "Total Estimated Balance :") & " " & formatted(grandTotal) & " " & thisCurrency
         colTickerUSD.Text = getLang("TextMy", "My") & " " & thisCurrency & "(" & thisCurrencySymbol & ")"
         colTickerLocal.Text = getLang("TextIn", "In") & " " & thisCurrency
 
