@@ -1,0 +1,130 @@
+Imports System.Globalization
+Imports System.Net.Http
+Imports Newtonsoft.Json.Linq
+
+''' <summary>
+''' Fetching prices through generateTicker's own path, from the exchange stand-in, on rows of the
+''' local exchanges of stubs/custom_local.bti.
+''' </summary>
+Public Class FetchTests
+    ''' <summary>The program's shared handler with a count of the requests sent through it.</summary>
+    Private Class CountingHandler
+        Inherits HttpClientHandler
+        Public ReadOnly Requests As New List(Of String)
+
+        Protected Overrides Function SendAsync(request As HttpRequestMessage, cancellationToken As Threading.CancellationToken) As Task(Of HttpResponseMessage)
+            SyncLock Requests
+                Requests.Add(request.Method.ToString() & " " & request.RequestUri.ToString())
+            End SyncLock
+            Return MyBase.SendAsync(request, cancellationToken)
+        End Function
+    End Class
+
+    ''' <summary>Loads the local exchanges, adds the rows, runs cycles, and removes the rows again.</summary>
+    Private Sub RunCycles(keys As String(), cycles As Integer, check As Action(Of AlsaLor.frmmain, CountingHandler, Integer))
+        Dim f = TestEnv.Main()
+        AlsaLor.modPref.dirPref() ' creates the data folder when this test runs first
+        File.WriteAllText(Path.Combine(TestEnv.DataDir, "custom_local.bti"),
+                          File.ReadAllText(Path.Combine(StubServer.Program.DataDir, "custom_local.bti")).Replace("127.0.0.1:18080/", "127.0.0.1:" & TestEnv.StubPort & "/"))
+        UiAwait(Function() AlsaLor.modExchange.LoadSettingsAsync(False))
+        Dim saved = AlsaLor.modPref.defaultHandler
+        Dim counting As New CountingHandler()
+        Dim added As New List(Of ListViewItem)
+        Dim wasBar As Boolean
+        Try
+            Ui(Sub()
+                   ' The bar is open, so each cycle writes its page.
+                   wasBar = f.chkBarWidget.Checked
+                   f.chkBarWidget.Checked = True
+                   For Each key In keys
+                       ' As frmadd's list: a created ListView whose selected item is named by the key.
+                       Using lv As New ListView()
+                           lv.CreateControl()
+                           lv.Items.Add(key, key, "").Selected = True
+                           f.ItemAddToTicker(lv)
+                       End Using
+                       Dim last = f.listTicker.Items(f.listTicker.Items.Count - 1)
+                       If CStr(last.Tag) = key Then added.Add(last)
+                   Next
+               End Sub)
+            Assert.Equal(keys, added.Select(Function(it) CStr(it.Tag)).ToArray())
+            For c = 1 To cycles
+                ' A cycle the timer started runs to its end first; the next starts 30 ticks later.
+                UiAwait(Async Function()
+                            While f.inGeneration
+                                Await Task.Delay(50)
+                            End While
+                            AlsaLor.modPref.defaultHandler = counting
+                            Await f.generateTicker()
+                        End Function)
+                Ui(Sub() check(f, counting, c))
+            Next
+        Finally
+            AlsaLor.modPref.defaultHandler = saved
+            Ui(Sub()
+                   For Each it In added
+                       f.listTicker.Items.Remove(it)
+                   Next
+                   CallPrivate(f, "saveTickerData")
+                   f.chkBarWidget.Checked = wasBar
+                   ' The cycle showed the status bar's progress bar. Under Mono its finalizer, run at
+                   ' the process's end when X is gone, throws and ends the run before the results are
+                   ' written; the window keeps it until then anyway.
+                   GC.SuppressFinalize(f.pBar)
+               End Sub)
+        End Try
+    End Sub
+
+    Private Shared Function Row(f As AlsaLor.frmmain, key As String) As ListViewItem
+        Return f.listTicker.Items.Cast(Of ListViewItem).First(Function(it) CStr(it.Tag) = key)
+    End Function
+
+    Private Shared Function Num(text As String) As Decimal
+        Return Decimal.Parse(text, NumberStyles.Any, CultureInfo.InvariantCulture)
+    End Function
+
+    <Fact>
+    Public Sub CycleFillsColumnsFromTheAnswersAndAsksABatchExchangeOnce()
+        Dim prices As New List(Of Decimal)
+        RunCycles({"local_batch|BTCUSD", "local_batch|ETHUSD", "local_single|ETHBTC"}, 2,
+                  Sub(f, counting, cycle)
+                      ' One request per exchange and cycle: the batch answer serves both its rows.
+                      Assert.Equal(cycle, counting.Requests.Where(Function(r) r.Contains("/exchange/batch/tickers")).Count())
+                      Assert.Equal(cycle, counting.Requests.Where(Function(r) r.Contains("/exchange/single/ticker?symbol=ETHBTC")).Count())
+                      Dim answer = CType(GetPrivate(f, "temporaryJObject"), Dictionary(Of String, JToken))("local_batch")
+                      For Each symbol In {"BTCUSD", "ETHUSD"}
+                          Dim m = answer.SelectToken("$[?(@.symbol=='" & symbol & "')]")
+                          Dim it = Row(f, "local_batch|" & symbol)
+                          Assert.Equal(Num(m("lastPrice")), CDec(it.SubItems(8).Tag))
+                          Assert.EndsWith(" USD", it.SubItems(8).Text)
+                          Assert.Equal(Num(m("priceChange")) & "|" & Num(m("priceChangePercent")), CStr(it.SubItems(13).Tag))
+                          Assert.Contains("%", it.SubItems(13).Text)
+                          Assert.Equal(Num(m("volume")) & "|" & Num(m("quoteVolume")), CStr(it.SubItems(14).Tag))
+                          prices.Add(CDec(it.SubItems(8).Tag))
+                      Next
+                      Assert.InRange(CDec(Row(f, "local_single|ETHBTC").SubItems(8).Tag), 0.0487D, 0.0497D)
+                  End Sub)
+        ' The stand-in moves its prices on every request, so the second cycle shows new ones.
+        Assert.NotEqual(prices(0), prices(2))
+    End Sub
+
+    <Fact>
+    Public Sub FailedRequestShowsDashWhilePostAndEvalRowsAreFilled()
+        RunCycles({"local_single|NOPEUSD", "local_post|SOLUSD", "local_multi|LTCUSD"}, 1,
+                  Sub(f, counting, cycle)
+                      ' The POST body names the coin; pxE8 with currentdivide 8 is the price.
+                      Assert.Contains("POST " & TestEnv.StubUrl & "exchange/post/info", counting.Requests)
+                      Assert.InRange(CDec(Row(f, "local_post|SOLUSD").SubItems(8).Tag), 148D, 152D)
+                      ' The percent of local_multi is an eval: expression over price and previous close.
+                      Dim multi = Row(f, "local_multi|LTCUSD")
+                      Dim price = CDec(multi.SubItems(8).Tag)
+                      Dim parts = CStr(multi.SubItems(13).Tag).Split("|"c)
+                      Assert.InRange(price, 84D, 86D)
+                      Assert.Equal(Math.Round((price - 85D) / 85D * 100, 6), Math.Round(CDec(parts(1)), 6))
+                      ' The unknown coin's request is answered 404: the bar shows '-' for it.
+                      Dim page = File.ReadAllText(Path.Combine(TestEnv.DataDir, "template", f.cboskin.Text, "_generated_bar.html"))
+                      Assert.Contains("<span class=""name"">Nope Coin</span><span class=""value"">- USD</span>", page)
+                      Assert.Contains("<span class=""name"">Solana</span><span class=""value"">1", page)
+                  End Sub)
+    End Sub
+End Class
