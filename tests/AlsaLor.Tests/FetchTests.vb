@@ -67,10 +67,6 @@ Public Class FetchTests
                    Next
                    CallPrivate(f, "saveTickerData")
                    f.chkBarWidget.Checked = wasBar
-                   ' The cycle showed the status bar's progress bar. Under Mono its finalizer, run at
-                   ' the process's end when X is gone, throws and ends the run before the results are
-                   ' written; the window keeps it until then anyway.
-                   GC.SuppressFinalize(f.pBar)
                End Sub)
         End Try
     End Sub

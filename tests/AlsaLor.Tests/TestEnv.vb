@@ -103,6 +103,10 @@ Public Module TestEnv
         Return Ui(Function()
                       Dim f = AlsaLor.My.MyProject.Forms.frmmain
                       If Not f.Visible Then f.Show()
+                      ' A fetch shows the status bar's progress bar. Under Mono its finalizer, run at the
+                      ' process's end when the X display is gone, throws and ends the runner before the
+                      ' results are written; the window lives until then, so the finalizer is not needed.
+                      GC.SuppressFinalize(f.pBar)
                       Application.DoEvents()
                       Return f
                   End Function)

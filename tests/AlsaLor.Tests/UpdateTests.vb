@@ -13,10 +13,6 @@ Public Class UpdateTests
             Messages.Clear()
         End SyncLock
         UiAwait(Function() CallPrivate(f, "checkUpdateAsync", mode))
-        ' The download has shown the status bar's progress bar. Mono's ToolStripControlHost
-        ' finalizer disposes its painted control after the X display is gone at the end of the
-        ' run and fails the runner; frmmain lives until then, so its finalizer is not needed.
-        GC.SuppressFinalize(f.pBar)
     End Sub
 
     <Fact>
