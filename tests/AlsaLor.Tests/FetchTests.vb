@@ -23,10 +23,7 @@ Public Class FetchTests
     ''' <summary>Loads the local exchanges, adds the rows, runs cycles, and removes the rows again.</summary>
     Private Sub RunCycles(keys As String(), cycles As Integer, check As Action(Of AlsaLor.frmmain, CountingHandler, Integer))
         Dim f = TestEnv.Main()
-        AlsaLor.modPref.dirPref() ' creates the data folder when this test runs first
-        File.WriteAllText(Path.Combine(TestEnv.DataDir, "custom_local.bti"),
-                          File.ReadAllText(Path.Combine(StubServer.Program.DataDir, "custom_local.bti")).Replace("127.0.0.1:18080/", "127.0.0.1:" & TestEnv.StubPort & "/"))
-        UiAwait(Function() AlsaLor.modExchange.LoadSettingsAsync(False))
+        UseLocalExchanges()
         Dim saved = AlsaLor.modPref.defaultHandler
         Dim counting As New CountingHandler()
         Dim added As New List(Of ListViewItem)

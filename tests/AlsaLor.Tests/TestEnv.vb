@@ -112,6 +112,17 @@ Public Module TestEnv
                   End Function)
     End Function
 
+    ''' <summary>
+    ''' Puts the local exchanges (stubs/custom_local.bti) into the data folder pointing at this
+    ''' run's stand-in, as start.sh does, and loads the database again.
+    ''' </summary>
+    Public Sub UseLocalExchanges()
+        AlsaLor.modPref.dirPref()
+        File.WriteAllText(Path.Combine(DataDir, "custom_local.bti"),
+                          File.ReadAllText(Path.Combine(StubServer.Program.DataDir, "custom_local.bti")).Replace("http://127.0.0.1:18080/", StubUrl))
+        UiAwait(Function() AlsaLor.modExchange.LoadSettingsAsync(False))
+    End Sub
+
     ''' <summary>Calls a private member of an object by name (handlers that nothing else exposes).</summary>
     Public Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
         Dim m = target.GetType().GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).
