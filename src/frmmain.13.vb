@@ -85,8 +85,6 @@ Partial Public Class frmmain
         Next
 
         labTotalBalance.Text = getLang("labTotalBalance", "Total Estimated Balance :") & " " & formatted(grandTotal) & " " & thisCurrency
-        colTickerUSD.Text = getLang("TextMy", "My") & " " & thisCurrency & "(" & thisCurrencySymbol & ")"
-        colTickerLocal.Text = getLang("TextIn", "In") & " " & thisCurrency
 
         If Not forTemplate Then Return ""
         Dim summary As String = ""
