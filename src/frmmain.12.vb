@@ -1,5 +1,3 @@
-Imports System.Globalization
-Imports System.Text.RegularExpressions
 Imports Newtonsoft.Json.Linq
 
 Partial Public Class frmmain

@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports Newtonsoft.Json.Linq
 
 Partial Public Class frmmain

@@ -8,7 +8,6 @@
 ' The answers come from the price table data/prices.txt (stubs/prices.txt); every request puts
 ' the asked prices somewhere within 0.5% of the table price, so cycles differ. An unknown
 ' symbol gets 404 (400 for POST).
-Imports System.Globalization
 Imports Newtonsoft.Json.Linq
 
 Public Class ExchangeStub

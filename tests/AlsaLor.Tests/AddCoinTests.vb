@@ -1,5 +1,3 @@
-Imports System.Threading
-
 Public Class AddCoinTests
     ''' <summary>Presses the dialog's add button once generateTicker has enabled it again.</summary>
     Private Sub PressAdd(dialog As AlsaLor.frmadd)

@@ -1,5 +1,3 @@
-Imports System.Globalization
-Imports System.Net.Http
 Imports Newtonsoft.Json.Linq
 
 ''' <summary>

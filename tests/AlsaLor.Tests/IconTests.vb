@@ -1,5 +1,3 @@
-Imports System.ComponentModel
-
 Public Class IconTests
     ''' <summary>Adds a row as the add path builds it (name and 15 sub-items) to listTicker.</summary>
     Private Shared Function AddRow(f As AlsaLor.frmmain, key As String) As Integer

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class ProTests
     <Fact>
     Public Sub LicenceIsNotValidAgainstTheStandIn()
