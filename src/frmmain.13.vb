@@ -69,12 +69,13 @@ Partial Public Class frmmain
             If Not sums.ContainsKey(quote) Then sums(quote) = 0
             sums(quote) += total
             If toCurrency.ContainsKey(quote.ToUpper) Then
-                Dim price As Decimal = Decimal.Parse(listTicker.Items(i).SubItems(8).Tag) * toCurrency(quote.ToUpper)
+                Dim rate As Decimal = toCurrency(quote.ToUpper)
+                Dim price As Decimal = Decimal.Parse(listTicker.Items(i).SubItems(8).Tag) * rate
                 listTicker.Items(i).SubItems(15).Tag = price
                 listTicker.Items(i).SubItems(15).Text = formatted(price)
-                listTicker.Items(i).SubItems(9).Tag = total * toCurrency(quote.ToUpper)
-                listTicker.Items(i).SubItems(9).Text = formatted(total * toCurrency(quote.ToUpper))
-                grandTotal += total * toCurrency(quote.ToUpper)
+                listTicker.Items(i).SubItems(9).Tag = total * rate
+                listTicker.Items(i).SubItems(9).Text = formatted(total * rate)
+                grandTotal += total * rate
             Else
                 listTicker.Items(i).SubItems(15).Tag = 0
                 listTicker.Items(i).SubItems(15).Text = ""
