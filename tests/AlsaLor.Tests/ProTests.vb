@@ -30,6 +30,12 @@ Public Class ProTests
                                          End Sub)
         tick(True)
         Assert.Contains(Application.ExecutablePath, File.ReadAllText(launcher))
+        ' The next start shows the box ticked while the launcher is there.
+        Assert.True(Ui(Function()
+                           Dim nextStart As New AlsaLor.frmmain()
+                           CallPrivate(nextStart, "frmmain_Load", nextStart, EventArgs.Empty)
+                           Return nextStart.chkAutoLaunch.Checked
+                       End Function))
         tick(False)
         Assert.False(File.Exists(launcher))
     End Sub
