@@ -100,6 +100,7 @@ Partial Public Class frmmain
 
             Catch ex As Exception
                 MsgBox(modLanguage.getLang("MsgNoTemplate", "Template file not found. Please correctly place the template files.") + " [BAR WIDGET]", MsgBoxStyle.Critical, modLanguage.getLang("TextError", "Error"))
+                inGeneration = False
                 GoTo endgenerate
             End Try
 
@@ -166,6 +167,7 @@ Partial Public Class frmmain
 
             Catch ex As Exception
                 MsgBox(modLanguage.getLang("MsgNoTemplate", "Template file not found. Please correctly place the template files.") + " [BOX WIDGET]", MsgBoxStyle.Critical, modLanguage.getLang("TextError", "Error"))
+                inGeneration = False
                 GoTo endgenerate
             End Try
 
