@@ -118,4 +118,65 @@ Public Class FetchTests
                       Assert.Contains("<span class=""name"">Solana</span><span class=""value"">1", page)
                   End Sub)
     End Sub
+
+    <Fact>
+    Public Sub MyAmountAndPriceGiveTotalAndProfitAndAreKept()
+        Dim listFile = Path.Combine(TestEnv.DataDir, "ticker.list")
+        RunCycles({"local_single|BTCUSD"}, 1,
+                  Sub(f, counting, cycle)
+                      Dim it = Row(f, "local_single|BTCUSD")
+                      Dim price = CDec(it.SubItems(8).Tag)
+                      Dim handle = f.listTicker.Handle
+                      f.listTicker.SelectedItems.Clear()
+                      it.Selected = True
+                      f.txtMyAmount.Text = "2"
+                      f.txtMyPrice.Text = "60000"
+                      f.txtMyNote.Text = "long"
+                      CallPrivate(f, "btnSetMyAmount_Click", f.btnSetMyAmount, EventArgs.Empty)
+                      Assert.Equal(2 * price, CDec(it.SubItems(7).Tag))
+                      Assert.Equal(2 * (price - 60000D), CDec(CStr(it.SubItems(11).Tag).Split("|"c)(0)))
+                      ' A non-number amount is refused with a message; the stored one stays.
+                      SyncLock Messages
+                          Messages.Clear()
+                      End SyncLock
+                      f.txtMyAmount.Text = "two"
+                      CallPrivate(f, "btnSetMyAmount_Click", f.btnSetMyAmount, EventArgs.Empty)
+                      Assert.Contains(Messages, Function(m) m.StartsWith("Invalid number pattern"))
+                      Dim doc As New XmlDocument()
+                      doc.Load(listFile)
+                      Dim saved = doc.SelectSingleNode("/ticker/item[exchange_id='local_single' and coin_symbol='BTCUSD']")
+                      Assert.Equal("2|60000|long", saved("my_amount").InnerText & "|" & saved("my_price").InnerText & "|" & saved("my_note").InnerText)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PriceAboveAnAlarmOpensThePopUpAndTurnsTheAlarmOff()
+        Dim f = TestEnv.Main()
+        Dim cond As New ListViewItem("cond") With {.Tag = "local_single|BTCUSD|0|1|3|sell now|on"}
+        Dim wasConditional As Boolean
+        Ui(Sub()
+               wasConditional = f.chkConditional.Checked
+               f.chkConditional.Checked = True
+               f.listCond.Items.Add(cond).Checked = True
+           End Sub)
+        Try
+            RunCycles({"local_single|BTCUSD"}, 1,
+                      Sub(g, counting, cycle)
+                          Dim alert = Application.OpenForms.OfType(Of AlsaLor.frmalert).Last()
+                          Dim text = alert.labMsg.Text
+                          alert.Close()
+                          Assert.StartsWith("[Bitcoin] of [Local Single] is now above 1 USD (", text)
+                          Assert.EndsWith("sell now", text)
+                      End Sub)
+            Dim doc As New XmlDocument()
+            doc.Load(Path.Combine(TestEnv.DataDir, "conditional.list"))
+            Assert.Equal("off", doc.SelectSingleNode("/conditional/item[exchange_id='local_single' and coin_symbol='BTCUSD']/alarm_trigger").InnerText)
+        Finally
+            Ui(Sub()
+                   f.listCond.Items.Remove(cond)
+                   CallPrivate(f, "saveCondData")
+                   f.chkConditional.Checked = wasConditional
+               End Sub)
+        End Try
+    End Sub
 End Class

@@ -87,4 +87,16 @@ Public Class PreferenceTests
         Assert.Contains(Directory.GetFiles(Path.Combine(TestEnv.DataDir, "log"), "*.log"),
                         Function(p) File.ReadAllText(p).Contains(vbTab & ":log line from the test"))
     End Sub
+
+    <Fact>
+    Public Sub BackupNowCopiesThePortfolioAndPreferences()
+        Dim f = TestEnv.Main()
+        Ui(Sub()
+               CallPrivate(f, "saveTickerData")
+               CallPrivate(f, "btnBackupNow_Click", f.btnBackupNow, EventArgs.Empty)
+           End Sub)
+        Dim folder = Directory.GetDirectories(Path.Combine(TestEnv.DataDir, "backup"), "manual-backup-*").OrderBy(Function(d) Directory.GetCreationTimeUtc(d)).Last()
+        Assert.Equal(File.ReadAllText(Path.Combine(TestEnv.DataDir, "ticker.list")), File.ReadAllText(Path.Combine(folder, "ticker.list")))
+        Assert.True(File.Exists(Path.Combine(folder, "preference.ini")))
+    End Sub
 End Class
