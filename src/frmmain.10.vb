@@ -204,15 +204,16 @@ Partial Public Class frmmain
             global_ini_shadow = getPrefFrom("shadow", IO.Path.Combine(current_skinboxpath, "settings.ini"))
             If global_ini_shadow = "yes" Then global_ini_shadow = "yes" Else global_ini_shadow = "no"
 
-            frmwidget.CreateGraphics()
+            frmwidget.CreateGraphics().Dispose()
 
         End If
 
         ' --- do data generate
 
-        If cycleStack >= 100 Then
-            ' cycleStack runs from 1 to 100 and then wraps: 99 becomes 100, and 100 becomes 1.
-            ' historyStack therefore needs slots up to index 100, and slot 0 is never written.
+        If cycleStack >= 101 Then
+            ' cycleStack runs from 1 to 101 and then wraps: 100 becomes 101, and 101 becomes 1, so
+            ' the 100-cycle condition can reach slot 1. historyStack therefore needs slots up to
+            ' index 101, and slot 0 is never written.
             ' totalCycle keeps counting and is what the menus show.
             cycleStack = 0
         End If
@@ -228,7 +229,7 @@ Partial Public Class frmmain
 
         ' clear current stack
         If Not historyStack(cycleStack) Is Nothing Then
-            ' The slot being reused holds the data of the cycle 100 runs back. It is cleared
+            ' The slot being reused holds the data of the cycle 101 runs back. It is cleared
             ' because the history and prevStack writes use Add, which throws on a key that is
             ' already present.
             historyStack(cycleStack).Clear()
@@ -1367,7 +1368,7 @@ Partial Public Class frmmain
                                             ' change since previous cycle
 
                                             ' really need to exist at least 1 previous
-                                            If cycleStack - 1 >= 1 AndAlso
+                                            If cycleStack - 1 >= 1 AndAlso historyStack(cycleStack - 1).ContainsKey(current_key + "-value") AndAlso
                                                     Convert.ToDouble(Math.Abs(current_value_num - Decimal.Parse(historyStack(cycleStack - 1)(current_key + "-value")))) >= Math.Abs(cond_value) Then
                                                 ' Reached when the move since the previous cycle is
                                                 ' at least the threshold; the sign of the threshold
@@ -1383,7 +1384,7 @@ Partial Public Class frmmain
                                             ' change since 5 cycles ago
 
                                             ' really need to exist at least 5 previous
-                                            If cycleStack - 5 >= 1 AndAlso
+                                            If cycleStack - 5 >= 1 AndAlso historyStack(cycleStack - 5).ContainsKey(current_key + "-value") AndAlso
                                                     Convert.ToDouble(Math.Abs(current_value_num - Decimal.Parse(historyStack(cycleStack - 5)(current_key + "-value")))) >= Math.Abs(cond_value) Then
                                                 ' Needs cycleStack of at least 6, so after each wrap
                                                 ' to 1 this type stays quiet for five cycles. By the
@@ -1396,7 +1397,7 @@ Partial Public Class frmmain
                                             ' change since 10 cycles ago
 
                                             ' really need to exist at least 10 previous
-                                            If cycleStack - 10 >= 1 AndAlso
+                                            If cycleStack - 10 >= 1 AndAlso historyStack(cycleStack - 10).ContainsKey(current_key + "-value") AndAlso
                                                     Convert.ToDouble(Math.Abs(current_value_num - Decimal.Parse(historyStack(cycleStack - 10)(current_key + "-value")))) >= Math.Abs(cond_value) Then
                                                 cond_postproc = 5 ' changed since 10 cycles ago
                                             End If
@@ -1405,7 +1406,7 @@ Partial Public Class frmmain
                                             ' change since 50 cycles ago
 
                                             ' really need to exist at least 50 previous
-                                            If cycleStack - 50 >= 1 AndAlso
+                                            If cycleStack - 50 >= 1 AndAlso historyStack(cycleStack - 50).ContainsKey(current_key + "-value") AndAlso
                                                     Convert.ToDouble(Math.Abs(current_value_num - Decimal.Parse(historyStack(cycleStack - 50)(current_key + "-value")))) >= Math.Abs(cond_value) Then
                                                 cond_postproc = 6 ' changed since 50 cycles ago
                                             End If
@@ -1414,7 +1415,7 @@ Partial Public Class frmmain
                                             ' change since 100 cycles ago
 
                                             ' really need to exist at least 100 previous
-                                            If cycleStack - 100 >= 1 AndAlso
+                                            If cycleStack - 100 >= 1 AndAlso historyStack(cycleStack - 100).ContainsKey(current_key + "-value") AndAlso
                                                     Convert.ToDouble(Math.Abs(current_value_num - Decimal.Parse(historyStack(cycleStack - 100)(current_key + "-value")))) >= Math.Abs(cond_value) Then
                                                 cond_postproc = 7 ' changed since 100 cycles ago
                                             End If

@@ -102,24 +102,24 @@ Class ListTickerColumnSorter
             Dim subY As ListViewItem.ListViewSubItem = CType(y, ListViewItem).SubItems(col)
             ' Empty cells return before the descending flip too, so they stay below filled cells
             ' in either direction.
-            If subX.Text = "" Then Return 1
+            If subX.Text = "" Then Return If(subY.Text = "", 0, 1)
             If subY.Text = "" Then Return -1
             If (col >= 0 AndAlso col <= 5) OrElse col = 12 Then
                 compareResult = stringCompare.Compare(subX.Text, subY.Text)
             ElseIf col = 6 OrElse col = 10 Then
-                compareResult = If(Decimal.Parse(subX.Text) > Decimal.Parse(subY.Text), 1, -1)
+                compareResult = Decimal.Compare(Decimal.Parse(subX.Text), Decimal.Parse(subY.Text))
             ElseIf col = 7 OrElse col = 8 OrElse col = 9 Then
-                compareResult = If(Decimal.Parse(subX.Tag) > Decimal.Parse(subY.Tag), 1, -1)
+                compareResult = Decimal.Compare(Decimal.Parse(subX.Tag), Decimal.Parse(subY.Tag))
             ElseIf col = 11 OrElse col = 14 Then
                 ' These tags hold text and a number split by "|". Only the part after the first
                 ' "|" is compared, so "x|12.5" sorts as 12.5.
                 Dim tagX As Decimal = Decimal.Parse(subX.Tag.ToString.Split("|"c)(1))
                 Dim tagY As Decimal = Decimal.Parse(subY.Tag.ToString.Split("|"c)(1))
-                compareResult = If(tagX > tagY, 1, -1)
+                compareResult = Decimal.Compare(tagX, tagY)
             ElseIf col = 13 Then
                 Dim tagX As Decimal = Decimal.Parse(subX.Tag.ToString.Split("|"c)(1))
                 Dim tagY As Decimal = Decimal.Parse(subY.Tag.ToString.Split("|"c)(1))
-                compareResult = If(tagX > tagY, 1, -1)
+                compareResult = Decimal.Compare(tagX, tagY)
             End If
             ' Determine whether the sort order is descending.
             If _sort = SortOrder.Descending Then

@@ -213,15 +213,15 @@ Partial Public Class frmmain
                 Dim successful As Boolean = True
                 Try
                     'save new database
-                    Dim sw As New StreamWriter(Path.Combine(dirPref, "exchanges.bti"), False, Encoding.UTF8)
+                    Using sw As New StreamWriter(Path.Combine(dirPref, "exchanges.bti"), False, Encoding.UTF8)
                     sw.WriteLine(exchangeData)
-                    sw.Close()
+                    End Using
 
                     linkNotice.Text = modLanguage.getLang("TextListDownloadDone", "Updated contents have been applied.")
                     linkNotice.Tag = "msg=" + modLanguage.getLang("TextListDownloadDoneMessage", "The latest list of exchange and cryptocurrecny has been downloaded and applied.")
                     successful = True
                 Catch ex As Exception
-
+                    successful = False
                     printLog("[Exception] fail to update exchange database, msg=" + ex.ToString, False)
                     MsgBox(modLanguage.getLang("MsgExchangeListUpdateFailed", "Downloading new exchange list has been failed. (200)" + vbCrLf + "Try again later"), vbCritical, modLanguage.getLang("TextError", "Error"))
                     ' Puts back the list saved above so a half-written exchanges.bti is not left

@@ -195,6 +195,7 @@ Partial Public Class frmmain
             Call UseMonospaceFont(chkUseMonospace.Checked)
 
         Catch ex As Exception
+            inUsingTickerList = False
             printLog("Error on adding: " & ex.ToString(), False)
             MsgBox(modLanguage.getLang("MsgManualExchangeBroadError", "There is an unknown error(s) occurred."),
                      MsgBoxStyle.Critical)
@@ -333,7 +334,7 @@ Partial Public Class frmmain
         Try
             ' The list is written to a .tmp file first. The real file is only overwritten once the
             ' XML is complete, so a failed write leaves the previous list in place.
-            Dim writer As XmlWriter = XmlWriter.Create(Path.Combine(dirPref(), fname & ".tmp"), settings)
+            Using writer As XmlWriter = XmlWriter.Create(Path.Combine(dirPref(), fname & ".tmp"), settings)
             writer.WriteStartDocument(True)
             writer.WriteComment("AlsaLor XML Property List")
 
@@ -394,14 +395,15 @@ Partial Public Class frmmain
             writer.WriteEndElement()
 
             writer.WriteEndDocument()
-            writer.Close()
+            End Using
 
             Try
-                ' If the copy fails, the error is ignored. The old list stays, and the .tmp file
-                ' is removed on the next save.
+                ' If the copy fails, the outer Catch reports it. The old list stays, and the .tmp
+                ' file is removed on the next save.
                 System.IO.File.Copy(Path.Combine(dirPref(), fname & ".tmp"), Path.Combine(dirPref(), fname), True)
                 System.IO.File.Delete(Path.Combine(dirPref(), fname & ".tmp"))
             Catch ex As Exception
+                Throw
 
             End Try
 
@@ -436,7 +438,7 @@ Partial Public Class frmmain
         End If
 
         Try
-            Dim writer As XmlWriter = XmlWriter.Create(Path.Combine(dirPref(), "conditional.list.tmp"), settings)
+            Using writer As XmlWriter = XmlWriter.Create(Path.Combine(dirPref(), "conditional.list.tmp"), settings)
             writer.WriteStartDocument(True)
             writer.WriteComment("AlsaLor XML Property List")
             writer.WriteStartElement("conditional")
@@ -489,12 +491,13 @@ Partial Public Class frmmain
             Next
             writer.WriteEndElement()
             writer.WriteEndDocument()
-            writer.Close()
+            End Using
 
             Try
                 System.IO.File.Copy(Path.Combine(dirPref(), "conditional.list.tmp"), Path.Combine(dirPref(), "conditional.list"), True)
                 System.IO.File.Delete(Path.Combine(dirPref(), "conditional.list.tmp"))
             Catch ex As Exception
+                Throw
 
             End Try
         Catch e As Exception

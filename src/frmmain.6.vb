@@ -19,19 +19,19 @@ Partial Public Class frmmain
         Dim symInSlash As String() = Split(sym, "/")
         'parse constant value
 
-        finalStr = Replace(finalStr, "%s", sym)
-
         finalStr = Replace(finalStr, "%sdash0", symInDash(0))
         If Not symInDash.Count < 2 Then finalStr = Replace(finalStr, "%sdash1", symInDash(1))
 
         finalStr = Replace(finalStr, "%sslash0", symInSlash(0))
         If Not symInSlash.Count < 2 Then finalStr = Replace(finalStr, "%sslash1", symInSlash(1))
 
-        finalStr = Replace(finalStr, "%b", base)
-        finalStr = Replace(finalStr, "%q", quote)
+        finalStr = Replace(finalStr, "%s", sym)
 
         finalStr = Replace(finalStr, "%bn", baseName)
         finalStr = Replace(finalStr, "%qn", quoteName)
+
+        finalStr = Replace(finalStr, "%b", base)
+        finalStr = Replace(finalStr, "%q", quote)
 
         'parse case sensitive value
         finalStr = Replace(finalStr, "%us", sym.ToUpper)
@@ -92,8 +92,6 @@ Partial Public Class frmmain
         End If
 
         'parse constant value
-        finalStr = Replace(finalStr, "%s", sym)
-
         finalStr = Replace(finalStr, "%sdash0", symInDash(0))
         finalStr = Replace(finalStr, "%usdash0", symInDash(0).ToUpper)
         finalStr = Replace(finalStr, "%lsdash0", symInDash(0).ToLower)
@@ -111,9 +109,7 @@ Partial Public Class frmmain
             finalStr = Replace(finalStr, "%lsslash1", symInSlash(1).ToLower)
             finalStr = Replace(finalStr, "%usslash1", symInSlash(1).ToUpper)
         End If
-
-        finalStr = Replace(finalStr, "%b", base)
-        finalStr = Replace(finalStr, "%q", quote)
+        finalStr = Replace(finalStr, "%s", sym)
 
         finalStr = Replace(finalStr, "%bn", baseName)
         finalStr = Replace(finalStr, "%uqn", quoteName.ToUpper)
@@ -121,6 +117,9 @@ Partial Public Class frmmain
         finalStr = Replace(finalStr, "%lqn", quoteName.ToLower)
         finalStr = Replace(finalStr, "%lbn", baseName.ToLower)
         finalStr = Replace(finalStr, "%qn", quoteName)
+
+        finalStr = Replace(finalStr, "%b", base)
+        finalStr = Replace(finalStr, "%q", quote)
 
         'parse case sensitive value
         finalStr = Replace(finalStr, "%us", sym.ToUpper)
@@ -179,7 +178,7 @@ Partial Public Class frmmain
             If Application.OpenForms.OfType(Of frmwidget).Any Then
                 frmwidget.TopMost = True
                 For Each x As Object In Application.OpenForms
-                    If x.GetType Is frmwidget Then
+                    If TypeOf x Is frmwidget Then
                         CType(x, frmwidget).TopMost = True
                         Exit For
                     End If
@@ -189,7 +188,7 @@ Partial Public Class frmmain
             If Application.OpenForms.OfType(Of frmwidget).Any Then
                 frmwidget.TopMost = False
                 For Each x As Object In Application.OpenForms
-                    If x.GetType Is frmwidget Then
+                    If TypeOf x Is frmwidget Then
                         CType(x, frmwidget).TopMost = False
                         Exit For
                     End If
@@ -357,10 +356,10 @@ Partial Public Class frmmain
             ' The Contains checks only skip work; the result is the same as replacing
             ' unconditionally.
             If tlink.Contains("%s") Then tlink = Replace(tlink, "%s", sym)
-            If tlink.Contains("%b") Then tlink = Replace(tlink, "%b", getCoinBaseByKey(currentKey))
-            If tlink.Contains("%q") Then tlink = Replace(tlink, "%q", getCoinQuoteByKey(currentKey))
             If tlink.Contains("%bn") Then tlink = Replace(tlink, "%bn", getBaseNameByKey(currentKey))
             If tlink.Contains("%qn") Then tlink = Replace(tlink, "%qn", getQuoteNameByKey(currentKey))
+            If tlink.Contains("%b") Then tlink = Replace(tlink, "%b", getCoinBaseByKey(currentKey))
+            If tlink.Contains("%q") Then tlink = Replace(tlink, "%q", getCoinQuoteByKey(currentKey))
             If tlink.Contains("%us") Then tlink = Replace(tlink, "%us", sym.ToUpper)
             If tlink.Contains("%ls") Then tlink = Replace(tlink, "%ls", sym.ToLower)
             If tlink.Contains("%ub") Then tlink = Replace(tlink, "%ub", getCoinBaseByKey(currentKey).ToUpper)

@@ -354,8 +354,8 @@ ErrorHandler:
 
 
     Private Sub CboCurrency_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboCurrency.SelectedIndexChanged
-        Debug.WriteLine(">> curr sel:" & cboCurrency.SelectedIndex & " SelItem=" & cboCurrency.SelectedItem.ToString & " / Text=" & cboCurrency.Text & " CurrSym()=" & currency_symbol(cboCurrency.SelectedIndex))
         If cboCurrency.SelectedIndex = -1 Then Exit Sub
+        Debug.WriteLine(">> curr sel:" & cboCurrency.SelectedIndex & " SelItem=" & cboCurrency.SelectedItem.ToString & " / Text=" & cboCurrency.Text & " CurrSym()=" & currency_symbol(cboCurrency.SelectedIndex))
         ' During initialization neither the preference nor the current currency fields are
         ' changed.
         If (inInitializing = True) Then Exit Sub

@@ -419,13 +419,13 @@ skipLine:
 
     ''' <summary>
     ''' This trims trailing zeros only after charDecimal. For example, "12.500" becomes "12.5" and
-    ''' "12.000" becomes "12", while "1200" is unchanged. Text without charDecimal, such as exponent
-    ''' forms, is returned as is.
+    ''' "12.000" becomes "12", while "1200" is unchanged. Text without charDecimal, and exponent
+    ''' forms such as "1.5E-10", are returned as is.
     ''' </summary>
     Private Function GetTruncated(fromValue As String) As String
         Dim converted As String = fromValue
         Try
-            If converted.Contains(charDecimal) Then
+            If converted.Contains(charDecimal) AndAlso Not converted.ToUpper.Contains("E") Then
                 converted = converted.TrimEnd("0"c)
                 If converted.EndsWith(charDecimal) Then converted = converted.TrimEnd(CChar(charDecimal))
             End If

@@ -9,11 +9,14 @@ Public Class FetchTests
     Private Class CountingHandler
         Inherits HttpClientHandler
         Public ReadOnly Requests As New List(Of String)
+        ''' <summary>While set, every request is answered 503 without reaching the stand-in.</summary>
+        Public Failing As Boolean
 
         Protected Overrides Function SendAsync(request As HttpRequestMessage, cancellationToken As Threading.CancellationToken) As Task(Of HttpResponseMessage)
             SyncLock Requests
                 Requests.Add(request.Method.ToString() & " " & request.RequestUri.ToString())
             End SyncLock
+            If Failing Then Return Task.FromResult(New HttpResponseMessage(Net.HttpStatusCode.ServiceUnavailable))
             Return MyBase.SendAsync(request, cancellationToken)
         End Function
     End Class
@@ -150,9 +153,41 @@ Public Class FetchTests
     End Sub
 
     <Fact>
-    Public Sub PriceAboveAnAlarmOpensThePopUpAndTurnsTheAlarmOff()
+    Public Sub UserExchangeFillsSplitSymbolsAndNamesInItsAddresses()
+        ' The symbol's parts and the base's name fill the request; the trade link names base and quote.
+        Dim userFile = Path.Combine(TestEnv.DataDir, "custom_split.bti")
+        File.WriteAllText(userFile, "<database version=""1""><exchange id=""local_split"" name=""Local Split"">" &
+            "<api>" & TestEnv.StubUrl & "exchange/single/ticker?symbol=%sdash0%sdash1&amp;name=%bn</api><link>" & TestEnv.StubUrl & "</link>" &
+            "<tradelink>" & TestEnv.StubUrl & "trade/%bn/%qn/%b</tradelink><datacurrent>$.lastPrice</datacurrent>" &
+            "<coin symbol=""BTC-USD"" name=""Bitcoin"" base=""BTC"" quote=""USD"" desc=""Bitcoin"" quotename=""US Dollar"" /></exchange></database>")
+        Try
+            RunCycles({"local_split|BTC-USD"}, 1,
+                      Sub(f, counting, cycle)
+                          Assert.Contains("GET " & TestEnv.StubUrl & "exchange/single/ticker?symbol=BTCUSD&name=Bitcoin", counting.Requests)
+                          Dim it = Row(f, "local_split|BTC-USD")
+                          Assert.InRange(CDec(it.SubItems(8).Tag), 64000D, 66000D)
+                          Dim handle = f.listTicker.Handle
+                          f.listTicker.SelectedItems.Clear()
+                          it.Selected = True
+                          Assert.Equal(TestEnv.StubUrl & "trade/Bitcoin/US Dollar/BTC", CStr(f.btnTrade.Tag))
+                      End Sub)
+        Finally
+            File.Delete(userFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TrimmingZerosLeavesExponentFormsWhole()
+        Dim trim = GetType(AlsaLor.frmmain).GetMethod("GetTruncated", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(String)}, Nothing)
         Dim f = TestEnv.Main()
-        Dim cond As New ListViewItem("cond") With {.Tag = "local_single|BTCUSD|0|1|3|sell now|on"}
+        Assert.Equal("12.5", trim.Invoke(f, {"12.500"}))
+        Assert.Equal("1.5E-10", trim.Invoke(f, {"1.5E-10"}))
+    End Sub
+
+    ''' <summary>Runs the given cycles with one alarm (a conditional.list Tag) in force, then removes it.</summary>
+    Private Sub WithAlarm(tag As String, run As Action)
+        Dim f = TestEnv.Main()
+        Dim cond As New ListViewItem("cond") With {.Tag = tag}
         Dim wasConditional As Boolean
         Ui(Sub()
                wasConditional = f.chkConditional.Checked
@@ -160,17 +195,7 @@ Public Class FetchTests
                f.listCond.Items.Add(cond).Checked = True
            End Sub)
         Try
-            RunCycles({"local_single|BTCUSD"}, 1,
-                      Sub(g, counting, cycle)
-                          Dim alert = Application.OpenForms.OfType(Of AlsaLor.frmalert).Last()
-                          Dim text = alert.labMsg.Text
-                          alert.Close()
-                          Assert.StartsWith("[Bitcoin] of [Local Single] is now above 1 USD (", text)
-                          Assert.EndsWith("sell now", text)
-                      End Sub)
-            Dim doc As New XmlDocument()
-            doc.Load(Path.Combine(TestEnv.DataDir, "conditional.list"))
-            Assert.Equal("off", doc.SelectSingleNode("/conditional/item[exchange_id='local_single' and coin_symbol='BTCUSD']/alarm_trigger").InnerText)
+            run()
         Finally
             Ui(Sub()
                    f.listCond.Items.Remove(cond)
@@ -178,5 +203,54 @@ Public Class FetchTests
                    f.chkConditional.Checked = wasConditional
                End Sub)
         End Try
+    End Sub
+
+    ''' <summary>Closes the newest alarm pop-up and returns its text; Nothing when none is open.</summary>
+    Private Shared Function TakeAlert() As String
+        Dim alert = Application.OpenForms.OfType(Of AlsaLor.frmalert).LastOrDefault()
+        If alert Is Nothing Then Return Nothing
+        alert.Close()
+        Return alert.labMsg.Text
+    End Function
+
+    <Fact>
+    Public Sub PriceAboveAnAlarmOpensThePopUpAndTurnsTheAlarmOff()
+        WithAlarm("local_single|BTCUSD|0|1|3|sell now|on",
+                  Sub()
+                      RunCycles({"local_single|BTCUSD"}, 1,
+                                Sub(g, counting, cycle)
+                                    Dim text = TakeAlert()
+                                    Assert.StartsWith("[Bitcoin] of [Local Single] is now above 1 USD (", text)
+                                    Assert.EndsWith("sell now", text)
+                                End Sub)
+                      Dim doc As New XmlDocument()
+                      doc.Load(Path.Combine(TestEnv.DataDir, "conditional.list"))
+                      Assert.Equal("off", doc.SelectSingleNode("/conditional/item[exchange_id='local_single' and coin_symbol='BTCUSD']/alarm_trigger").InnerText)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChangeAlarmAfterAFailedFetchKeepsTheRowOnTheBar()
+        ' Cycle 2 fails, so cycle 3 finds no price of the previous cycle to compare with.
+        WithAlarm("local_single|BTCUSD|3|1000000|3|moved|on",
+                  Sub() RunCycles({"local_single|BTCUSD"}, 3,
+                                  Sub(f, counting, cycle)
+                                      counting.Failing = (cycle = 1)
+                                      Dim page = File.ReadAllText(Path.Combine(TestEnv.DataDir, "template", f.cboskin.Text, "_generated_bar.html"))
+                                      Assert.Contains("<span class=""name"">Bitcoin</span><span class=""value"">" & If(cycle = 2, "- ", "6"), page)
+                                  End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub HundredCycleChangeAlarmFiresAHundredCyclesAfterTheFirstPrice()
+        Dim fired As Integer = 0
+        ' The cycle counter may stand anywhere when the row comes in: the alarm fires once the
+        ' counter has come round to the slot that holds the row's price of 100 cycles before.
+        WithAlarm("local_single|BTCUSD|7|0|3|moved|on",
+                  Sub() RunCycles({"local_single|BTCUSD"}, 202,
+                                  Sub(f, counting, cycle)
+                                      If TakeAlert() IsNot Nothing AndAlso fired = 0 Then fired = cycle
+                                  End Sub))
+        Assert.InRange(fired, 101, 202)
     End Sub
 End Class
