@@ -184,7 +184,7 @@ Public Class FetchTests
         Assert.Equal("1.5E-10", trim.Invoke(f, {"1.5E-10"}))
     End Sub
 
-    ''' <summary>Runs the given cycles with one alarm (a conditional.list Tag) in force, then removes it.</summary>
+    ''' <summary>Calls run with one alarm (a conditional.list Tag) in force, then removes the alarm.</summary>
     Private Sub WithAlarm(tag As String, run As Action)
         Dim f = TestEnv.Main()
         Dim cond As New ListViewItem("cond") With {.Tag = tag}
