@@ -72,7 +72,7 @@ Partial Public Class frmmain
         printLog("Update fetch and generation requested", False)
         Await generateTicker(False)
     End Sub
-    Private Async Sub ToolStripMenuItem2_ClickAsync(sender As Object, e As EventArgs) Handles UpdateTickerToolStripMenuItem.Click
+    Private Async Sub UpdateTickerToolStripMenuItem_ClickAsync(sender As Object, e As EventArgs) Handles UpdateTickerToolStripMenuItem.Click
         If inGeneration = True Then Exit Sub
         Debug.WriteLine("GEN: UpdateTickerMenuClick")
         Await generateTicker(False)

@@ -390,7 +390,7 @@ Partial Public Class frmmain
 
     End Sub
 
-    Private Sub btnApply_Click(sender As Object, e As EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         Call Me.Hide()
     End Sub
 
@@ -407,7 +407,7 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnCheckUpdate.Click
+    Private Sub btnCheckUpdate_Click(sender As Object, e As EventArgs) Handles btnCheckUpdate.Click
         btnCheckUpdate.Enabled = False
         Call checkUpdateAsync(2)
         ' Str gives a leading space for positive numbers (" 3"); Val reads that back, so the
@@ -424,13 +424,13 @@ Partial Public Class frmmain
         Call frmbrowser.goURL("https://www.tickerapp.example/request")
     End Sub
 
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles btnMoreTemplates.Click
+    Private Sub btnMoreTemplates_Click(sender As Object, e As EventArgs) Handles btnMoreTemplates.Click
         On Error Resume Next
         Call frmbrowser.Show()
         Call frmbrowser.goURL("https://www.tickerapp.example/templates")
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles btnRequestForMore2.Click
+    Private Sub btnRequestForMore2_Click(sender As Object, e As EventArgs) Handles btnRequestForMore2.Click
         'Visit the page for the most requested cryptocurrency to be added.
 
         Call frmbrowser.Show()
@@ -490,7 +490,7 @@ Partial Public Class frmmain
         Process.Start("mailto:support@tickerapp.example")
     End Sub
 
-    Private Sub btnBuy_Click(sender As Object, e As EventArgs) Handles btnPro1.Click
+    Private Sub btnPro1_Click(sender As Object, e As EventArgs) Handles btnPro1.Click
         Call frmpro.Show()
     End Sub
 

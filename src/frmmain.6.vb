@@ -170,7 +170,7 @@ Partial Public Class frmmain
     ''' Updates the default frmwidget instance and the first open frmwidget found, then stops.
     ''' Errors are ignored, so the preference is still written in both branches.
     ''' </summary>
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBoxWidgetTopmost.CheckedChanged
+    Private Sub chkBoxWidgetTopmost_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBoxWidgetTopmost.CheckedChanged
         On Error Resume Next
         If chkBoxWidgetTopmost.Checked = True Then
             'show 

@@ -42,7 +42,7 @@ Partial Public Class frmmain
         ControlPaint.DrawBorder3D(e.Graphics, sender.ClientRectangle, Border3DStyle.Etched)
     End Sub
 
-    Private Sub Button1_Click_4(sender As Object, e As EventArgs) Handles btnForceContentUpdate.Click
+    Private Sub btnForceContentUpdate_Click(sender As Object, e As EventArgs) Handles btnForceContentUpdate.Click
         ' The button stays disabled here so the forced update cannot be started twice from this
         ' click.
         btnForceContentUpdate.Enabled = False
@@ -222,7 +222,7 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub panSummary_Paint_1(sender As Object, e As PaintEventArgs) Handles panSummary.Paint
+    Private Sub panSummary_Paint(sender As Object, e As PaintEventArgs) Handles panSummary.Paint
         ControlPaint.DrawBorder3D(e.Graphics, sender.ClientRectangle, Border3DStyle.Bump)
 
     End Sub
