@@ -877,7 +877,7 @@ Partial Public Class frmmain
                             ' text.
                             If current_value > 0 AndAlso chkComma.Checked Then
                                 Dim current_value_check2 = Convert.ToDecimal(current_value).ToString("N", userNumber2)
-                                If Decimal.Parse(current_value_check2) = 0 Then current_value_check2 = current_value.ToString
+                                If Decimal.Parse(current_value_check2) = 0 Then current_value_check2 = current_value
                                 If chkTruncateZero.Checked Then current_value_check2 = GetTruncated(current_value_check2)
                                 listTicker.Items(i).SubItems(8).Text = current_value_check2 + " " + String.Format("{0,4}", listTicker.Items(i).SubItems(5).Text)
 
@@ -891,7 +891,7 @@ Partial Public Class frmmain
                             ' The column 8 Tag keeps the unrounded price. The column 11 Tag is
                             ' reset to '0|0', meaning profit|percent, and refilled below;
                             ' %myprofit% and %mypercent% are read from it.
-                            listTicker.Items(i).SubItems(8).Tag = CType(current_value_num, Decimal)
+                            listTicker.Items(i).SubItems(8).Tag = current_value_num
                             listTicker.Items(i).SubItems(11).Tag = "0|0"
 
                             ' Column 6 is the amount held and column 10 the bought price, both
@@ -912,7 +912,7 @@ Partial Public Class frmmain
                                     If chkTruncateZero.Checked Then current_totalprice_check = GetTruncated(current_totalprice_check)
                                     listTicker.Items(i).SubItems(7).Text = current_totalprice_check + " " + String.Format("{0,4}", listTicker.Items(i).SubItems(5).Text)
                                 End If
-                                listTicker.Items(i).SubItems(7).Tag = current_totalprice * 1
+                                listTicker.Items(i).SubItems(7).Tag = current_totalprice
 
                                 If Decimal.Parse(listTicker.Items(i).SubItems(10).Text) > 0 Then
                                     Dim yourprice As Decimal = Decimal.Parse(listTicker.Items(i).SubItems(10).Text)
@@ -1022,7 +1022,7 @@ Partial Public Class frmmain
                                 current_change = current_change_num.ToString
                             End If
                             If current_change_num > 0 AndAlso chkComma.Checked Then
-                                Dim currect_change_check2 = Convert.ToDecimal(current_change_num).ToString("N", userNumber2)
+                                Dim currect_change_check2 = current_change_num.ToString("N", userNumber2)
                                 If Decimal.Parse(currect_change_check2) > 0 Then
                                     current_change = currect_change_check2
                                 End If
@@ -1055,10 +1055,10 @@ Partial Public Class frmmain
 
                             ' The percent is always shown with two digits and grouping, whatever
                             ' the round-off setting: '-3.456%' becomes -3.46.
-                            current_percent = Convert.ToDecimal(current_percent_num).ToString("N2", userNumber2)
+                            current_percent = current_percent_num.ToString("N2", userNumber2)
 
                             ' for condition data
-                            current_percent_nonexp = Convert.ToDecimal(current_percent_num).ToString("N2", userNumber2)
+                            current_percent_nonexp = current_percent_num.ToString("N2", userNumber2)
 
                         End If
 
@@ -1132,7 +1132,7 @@ Partial Public Class frmmain
                             End If
 
                             If current_low_num > 0 AndAlso chkComma.Checked Then
-                                Dim current_low_check = Convert.ToDecimal(current_low_num).ToString("N", userNumber2)
+                                Dim current_low_check = current_low_num.ToString("N", userNumber2)
                                 If Decimal.Parse(current_low_check) > 0 Then
                                     current_low = current_low_check
                                 End If
@@ -1157,7 +1157,7 @@ Partial Public Class frmmain
                             End If
 
                             If current_high_num > 0 AndAlso chkComma.Checked Then
-                                Dim current_high_check = Convert.ToDecimal(current_high_num).ToString("N", userNumber2)
+                                Dim current_high_check = current_high_num.ToString("N", userNumber2)
                                 If Decimal.Parse(current_high_check) > 0 Then
                                     current_high = current_high_check
                                 End If
@@ -1196,7 +1196,7 @@ Partial Public Class frmmain
                             End If
 
                             If current_open_num > 0 AndAlso chkComma.Checked Then
-                                Dim current_open_check = Convert.ToDecimal(current_open_num).ToString("N", userNumber2)
+                                Dim current_open_check = current_open_num.ToString("N", userNumber2)
                                 If Decimal.Parse(current_open_check) > 0 Then
                                     current_open = current_open_check
                                 End If
@@ -1662,7 +1662,7 @@ Partial Public Class frmmain
                         ' above 1. Val reads the grouped text only up to its first comma, so
                         ' '1,234.50' gives 1, which still passes the > 0 test.
                         Dim current_value_check As String
-                        current_value_check = Convert.ToDecimal(current_value_num).ToString("N", userNumber2)
+                        current_value_check = current_value_num.ToString("N", userNumber2)
                         If Val(current_value_check) > 0 Then
                             current_value = current_value_check
                         End If

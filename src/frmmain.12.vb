@@ -17,8 +17,7 @@ Partial Public Class frmmain
     ''' as a JSON body.
     ''' </summary>
     Private Async Function getTickerFromWebAsyncPOST(url As String, client As HttpClient, bodyTemplate As String, excid As String, symbol As String, batch As Boolean, batchForce As Boolean) As Task(Of Dictionary(Of String, String))
-        Dim body = stringSymbolizerByKey(bodyTemplate, excid & "|" & symbol)
-        Return Await getTickerFromWebCoreAsync(url, client, body, excid, symbol, batch, batchForce)
+        Return Await getTickerFromWebCoreAsync(url, client, stringSymbolizerByKey(bodyTemplate, excid & "|" & symbol), excid, symbol, batch, batchForce)
     End Function
 
     Private Async Function getTickerFromWebCoreAsync(url As String, client As HttpClient, body As String, excid As String, symbol As String, batch As Boolean, batchForce As Boolean) As Task(Of Dictionary(Of String, String))
@@ -59,7 +58,6 @@ Partial Public Class frmmain
             Dim value = Decimal.Parse(json.SelectTokens(path).First.ToString(Newtonsoft.Json.Formatting.None).Trim(""""c), NumberStyles.Any, CultureInfo.InvariantCulture)
             equation = equation.Replace("{" & m.Value & "}", "(" & value.ToString(CultureInfo.InvariantCulture) & ")")
         Next
-        Dim result = New DataTable().Compute(equation, "")
-        Return Convert.ToString(result, CultureInfo.InvariantCulture)
+        Return Convert.ToString(New DataTable().Compute(equation, ""), CultureInfo.InvariantCulture)
     End Function
 End Class

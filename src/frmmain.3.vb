@@ -308,8 +308,7 @@ L0:
         If obj Is Nothing Then
             ' JToken.Parse throws on malformed content, and nothing here catches it, so the
             ' exception reaches the caller.
-            Dim localObj = JToken.Parse(content)
-            obj = localObj
+            obj = JToken.Parse(content)
             If isBatchType Then
                 temporaryJObject(excID) = obj
             End If
@@ -517,8 +516,7 @@ L0:
             End If
             If finalPath <> "" Then
                 ' Time is stored as the raw token text, with no eval or scaling support.
-                Dim time = obj.SelectTokens(finalPath).First.ToString()
-                dicResult.Add("time", time)
+                dicResult.Add("time", obj.SelectTokens(finalPath).First.ToString())
             Else
                 dicResult.Add("time", "")
             End If

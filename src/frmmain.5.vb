@@ -210,7 +210,7 @@ Partial Public Class frmmain
             End Try
 
             ' Condition indices 3 to 5 (ranking) restart the cycle count.
-            If Val(cboCondPre.SelectedIndex) >= 3 AndAlso Val(cboCondPre.SelectedIndex) <= 5 Then 'ranking
+            If cboCondPre.SelectedIndex >= 3 AndAlso cboCondPre.SelectedIndex <= 5 Then 'ranking
                 cycleStack = 0
             End If
 

@@ -111,7 +111,7 @@ Partial Public Class frmmain
                     If chkComma.Checked = True Then
                         ' "N" uses the culture's group separators and the RoundOffAt decimal
                         ' digits.
-                        Dim s As String = Convert.ToDecimal(Decimal.Parse(listTicker.SelectedItems(0).SubItems(7).Tag)).ToString("N", nfi)
+                        Dim s As String = Decimal.Parse(listTicker.SelectedItems(0).SubItems(7).Tag).ToString("N", nfi)
                         ' If rounding turns a small nonzero value into zero (0.004 at 2 digits
                         ' gives "0.00"), the unrounded value is shown instead, so a holding never
                         ' reads as 0.

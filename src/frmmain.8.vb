@@ -74,15 +74,15 @@ Partial Public Class frmmain
                 Debug.WriteLine("Change and percentage condition failed: " & ex.ToString)
             End Try
             ' The counter is reset only when the chosen condition is one of indices 3 to 5.
-            If Val(cboCondPre.SelectedIndex) >= 3 And Val(cboCondPre.SelectedIndex) <= 5 Then
+            If cboCondPre.SelectedIndex >= 3 And cboCondPre.SelectedIndex <= 5 Then
                 cycleStack = 0
             End If
-            listCond.Items.Item(curIndex).SubItems.Item(2).Text = cboCondPre.Text & " " & CDec(Decimal.Parse(txtCondValue.Text)) & " → " & cboCondPost.Text
+            listCond.Items.Item(curIndex).SubItems.Item(2).Text = cboCondPre.Text & " " & Decimal.Parse(txtCondValue.Text) & " → " & cboCondPost.Text
             listCond.Items.Item(curIndex).SubItems.Item(3).Text = cmessage
             ' The condition tag is pipe-separated: exchange id|pair symbol|pre index|value|post
             ' index|message|on. This is why the message may not contain "|", because an extra "|"
             ' would shift every later field.
-            listCond.Items.Item(curIndex).Tag = curTargetKey & "|" & cboCondPre.SelectedIndex & "|" & CDec(Decimal.Parse(txtCondValue.Text)) & "|" & cboCondPost.SelectedIndex & "|" & Trim(txtMessage.Text) & "|on"
+            listCond.Items.Item(curIndex).Tag = curTargetKey & "|" & cboCondPre.SelectedIndex & "|" & Decimal.Parse(txtCondValue.Text) & "|" & cboCondPost.SelectedIndex & "|" & Trim(txtMessage.Text) & "|on"
             txtMessage.Text = ""
         Catch ex As Exception
         Finally
