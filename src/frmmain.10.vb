@@ -171,7 +171,7 @@ Partial Public Class frmmain
                 GoTo endgenerate
             End Try
 
-            Dim BLOCK_WIDTH As Integer
+            Dim block_height As Integer
 
 
             Dim colorbox As String
@@ -193,7 +193,7 @@ Partial Public Class frmmain
             Dim rgbnetworkbox As String() = Split(colornetworkbox, ",")
             thisNewColorNetworkBox = Color.FromArgb(Val(rgbnetworkbox(0)), Val(rgbnetworkbox(1)), Val(rgbnetworkbox(2)))
 
-            BLOCK_WIDTH = Val(getPrefFrom("blockheight", IO.Path.Combine(current_skinboxpath, "settings.ini")))
+            block_height = Val(getPrefFrom("blockheight", IO.Path.Combine(current_skinboxpath, "settings.ini")))
 
 
             ' assemble final form
@@ -1982,23 +1982,23 @@ skiptheprocess:
                 For Each line As String In ticker_summary
                     Dim temp_bar As String = block_summary_bar
                     Dim temp_box As String = block_summary_box
-                    Dim temp_final As String()
-                    temp_final = Split(line, "=")
-                    If temp_final.Count >= 2 Then
-                        If Decimal.Parse(temp_final(1)) > 0 Then
+                    Dim summary_pair As String()
+                    summary_pair = Split(line, "=")
+                    If summary_pair.Count >= 2 Then
+                        If Decimal.Parse(summary_pair(1)) > 0 Then
                             If generate_bar Then
-                                If temp_final(0).StartsWith("__") Then
+                                If summary_pair(0).StartsWith("__") Then
                                     ' grand total handler
-                                    block_total_bar = Replace(block_total_bar, "%total%", GetTruncated(Decimal.Parse(temp_final(1)).ToString("N" & Integer.Parse(txtRoundOffCurrency.Text))))
+                                    block_total_bar = Replace(block_total_bar, "%total%", GetTruncated(Decimal.Parse(summary_pair(1)).ToString("N" & Integer.Parse(txtRoundOffCurrency.Text))))
                                     ' Grand totals use the currency round-off digits and per-quote
                                     ' sums the coin round-off digits, both in the current
                                     ' culture's 'N' format. GetTruncated is applied whether or not
                                     ' chkTruncateZero is checked. The round-off boxes must hold
                                     ' whole numbers for Integer.Parse.
-                                    block_total_bar = Replace(block_total_bar, "%value%", GetTruncated(Decimal.Parse(temp_final(1)).ToString("N" & Integer.Parse(txtRoundOffCurrency.Text))))
-                                    block_total_bar = Replace(block_total_bar, "%total_raw%", temp_final(1))
-                                    block_total_bar = Replace(block_total_bar, "%value_raw%", temp_final(1))
-                                    block_total_bar = Replace(block_total_bar, "%quote%", temp_final(0).Substring(2))
+                                    block_total_bar = Replace(block_total_bar, "%value%", GetTruncated(Decimal.Parse(summary_pair(1)).ToString("N" & Integer.Parse(txtRoundOffCurrency.Text))))
+                                    block_total_bar = Replace(block_total_bar, "%total_raw%", summary_pair(1))
+                                    block_total_bar = Replace(block_total_bar, "%value_raw%", summary_pair(1))
+                                    block_total_bar = Replace(block_total_bar, "%quote%", summary_pair(0).Substring(2))
                                     block_total_bar = Replace(block_total_bar, "%selected_currency_symbol%", thisCurrencySymbol)
                                     block_total_bar = Replace(block_total_bar, "%selected_currency_name%", thisCurrencyName)
                                     ' %selected_currency_symbol_cond% is empty when the symbol is
@@ -2014,13 +2014,13 @@ skiptheprocess:
 
                                 Else
                                     Dim temp_total As String
-                                    temp_total = GetTruncated(Decimal.Parse(temp_final(1)).ToString("N" & Integer.Parse(txtRoundOff.Text)))
+                                    temp_total = GetTruncated(Decimal.Parse(summary_pair(1)).ToString("N" & Integer.Parse(txtRoundOff.Text)))
                                     temp_bar = Replace(temp_bar, "%sum%", temp_total)
                                     temp_bar = Replace(temp_bar, "%value%", temp_total)
-                                    temp_bar = Replace(temp_bar, "%total_raw%", temp_final(1))
-                                    temp_bar = Replace(temp_bar, "%value_raw%", temp_final(1))
-                                    temp_bar = Replace(temp_bar, "%quote%", temp_final(0))
-                                    temp_bar = Replace(temp_bar, "%quote_name%", getNameBySymbol(temp_final(0)))
+                                    temp_bar = Replace(temp_bar, "%total_raw%", summary_pair(1))
+                                    temp_bar = Replace(temp_bar, "%value_raw%", summary_pair(1))
+                                    temp_bar = Replace(temp_bar, "%quote%", summary_pair(0))
+                                    temp_bar = Replace(temp_bar, "%quote_name%", getNameBySymbol(summary_pair(0)))
                                     temp_bar = Replace(temp_bar, "%selected_currency_symbol%", "")
                                     temp_bar = Replace(temp_bar, "%selected_currency_symbol_cond%", "")
                                     temp_bar = Replace(temp_bar, "%selected_currency_code%", "")
@@ -2029,13 +2029,13 @@ skiptheprocess:
                             End If
 
                             If generate_box Then
-                                If temp_final(0).StartsWith("__") Then
+                                If summary_pair(0).StartsWith("__") Then
                                     ' grand total handler
-                                    block_total_box = Replace(block_total_box, "%total%", GetTruncated(Decimal.Parse(temp_final(1)).ToString("N" & Integer.Parse(txtRoundOffCurrency.Text))))
-                                    block_total_box = Replace(block_total_box, "%value%", GetTruncated(Decimal.Parse(temp_final(1)).ToString("N" & Integer.Parse(txtRoundOffCurrency.Text))))
-                                    block_total_box = Replace(block_total_box, "%total_raw%", temp_final(1))
-                                    block_total_box = Replace(block_total_box, "%value_raw%", temp_final(1))
-                                    block_total_box = Replace(block_total_box, "%quote%", temp_final(0).Substring(2))
+                                    block_total_box = Replace(block_total_box, "%total%", GetTruncated(Decimal.Parse(summary_pair(1)).ToString("N" & Integer.Parse(txtRoundOffCurrency.Text))))
+                                    block_total_box = Replace(block_total_box, "%value%", GetTruncated(Decimal.Parse(summary_pair(1)).ToString("N" & Integer.Parse(txtRoundOffCurrency.Text))))
+                                    block_total_box = Replace(block_total_box, "%total_raw%", summary_pair(1))
+                                    block_total_box = Replace(block_total_box, "%value_raw%", summary_pair(1))
+                                    block_total_box = Replace(block_total_box, "%quote%", summary_pair(0).Substring(2))
                                     block_total_box = Replace(block_total_box, "%selected_currency_symbol%", thisCurrencySymbol)
                                     block_total_box = Replace(block_total_box, "%selected_currency_name%", thisCurrencyName)
                                     If thisCurrencySymbol.ToLower = thisCurrency.ToLower Then
@@ -2048,13 +2048,13 @@ skiptheprocess:
 
                                 Else
                                     Dim temp_total As String
-                                    temp_total = GetTruncated(Decimal.Parse(temp_final(1)).ToString("N" & Integer.Parse(txtRoundOff.Text)))
+                                    temp_total = GetTruncated(Decimal.Parse(summary_pair(1)).ToString("N" & Integer.Parse(txtRoundOff.Text)))
                                     temp_box = Replace(temp_box, "%sum%", temp_total)
                                     temp_box = Replace(temp_box, "%value%", temp_total)
-                                    temp_box = Replace(temp_box, "%total_raw%", temp_final(1))
-                                    temp_box = Replace(temp_box, "%value_raw%", temp_final(1))
-                                    temp_box = Replace(temp_box, "%quote%", temp_final(0))
-                                    temp_box = Replace(temp_box, "%quote_name%", getNameBySymbol(temp_final(0)))
+                                    temp_box = Replace(temp_box, "%total_raw%", summary_pair(1))
+                                    temp_box = Replace(temp_box, "%value_raw%", summary_pair(1))
+                                    temp_box = Replace(temp_box, "%quote%", summary_pair(0))
+                                    temp_box = Replace(temp_box, "%quote_name%", getNameBySymbol(summary_pair(0)))
                                     temp_box = Replace(temp_box, "%selected_currency_symbol%", "")
                                     temp_box = Replace(temp_box, "%selected_currency_symbol_cond%", "")
                                     temp_box = Replace(temp_box, "%selected_currency_code%", "")

@@ -294,7 +294,7 @@ L0:
         setStatusText(Replace(getLang("StatDigestTicker", "Digesting ticker data : " & getCoinDescByKey(excID & "|" & coinSymbol)), "%s", getCoinDescByKey(excID & "|" & coinSymbol)))
         Dim dicResult As New Dictionary(Of String, String)
         Dim obj As JToken = Nothing
-        Dim ipsi = excID & "|" & coinSymbol
+        Dim coinKey = excID & "|" & coinSymbol
         If isBatchType Then
             ' In batch mode the parsed response is cached per exchange in temporaryJObject, so
             ' every symbol of that exchange reads the same tree. While an entry exists for excID,
@@ -319,8 +319,8 @@ L0:
             Return Nothing
         End If
 
-        Dim coin_base = getCoinBaseByKey(ipsi)
-        Dim coin_quote = getCoinQuoteByKey(ipsi)
+        Dim coin_base = getCoinBaseByKey(coinKey)
+        Dim coin_quote = getCoinQuoteByKey(coinKey)
 
         ' "batch" records which mode produced this result.
         dicResult.Add("batch", YesNoConvert(isBatchType))
@@ -336,10 +336,10 @@ L0:
             ' its prefix. Anything else is a path whose symbol placeholders are filled in before
             ' SelectTokens.
             If json_value.StartsWith("eval:") Then
-                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, ipsi, coin_base, coin_quote)
+                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, coinKey, coin_base, coin_quote)
                 dicResult.Add("value", json_result)
             Else
-                Dim finalPath = stringSymbolizerByKey(json_value, ipsi, coin_base, coin_quote)
+                Dim finalPath = stringSymbolizerByKey(json_value, coinKey, coin_base, coin_quote)
                 ' First takes only the first match and throws when the path matches nothing. That
                 ' lands in the Catch and leaves "value" unset.
                 Dim price = obj.SelectTokens(finalPath).First.ToString()
@@ -360,10 +360,10 @@ L0:
         Try
             Dim json_value = CStr(getValueOfKeyFromExcID(excID, If(isBatchThanSingle, "datavolume_batch", "datavolume")))
             If json_value.StartsWith("eval:") Then
-                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, ipsi, coin_base, coin_quote)
+                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, coinKey, coin_base, coin_quote)
                 dicResult.Add("volume", json_result)
             Else
-                Dim finalPath = stringSymbolizerByKey(json_value, ipsi, coin_base, coin_quote)
+                Dim finalPath = stringSymbolizerByKey(json_value, coinKey, coin_base, coin_quote)
 
                 If finalPath = "" Then
                     dicResult.Add("volume", "")
@@ -385,10 +385,10 @@ L0:
         Try
             Dim json_value = CStr(getValueOfKeyFromExcID(excID, If(isBatchThanSingle, "datavolume_quote_batch", "datavolume_quote")))
             If json_value.StartsWith("eval:") Then
-                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, ipsi, coin_base, coin_quote)
+                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, coinKey, coin_base, coin_quote)
                 dicResult.Add("volume_quote", json_result)
             Else
-                Dim finalPath = stringSymbolizerByKey(json_value, ipsi, coin_base, coin_quote)
+                Dim finalPath = stringSymbolizerByKey(json_value, coinKey, coin_base, coin_quote)
 
                 If finalPath = "" Then
                     dicResult.Add("volume_quote", "")
@@ -412,10 +412,10 @@ L0:
         Try
             Dim json_value = CStr(getValueOfKeyFromExcID(excID, If(isBatchThanSingle, "datachange_batch", "datachange")))
             If json_value.StartsWith("eval:") Then
-                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, ipsi, coin_base, coin_quote)
+                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, coinKey, coin_base, coin_quote)
                 dicResult.Add("change", json_result)
             Else
-                Dim finalPath = stringSymbolizerByKey(json_value, ipsi, coin_base, coin_quote)
+                Dim finalPath = stringSymbolizerByKey(json_value, coinKey, coin_base, coin_quote)
                 If finalPath = "" Then
                     dicResult.Add("change", "")
                 Else
@@ -437,10 +437,10 @@ L0:
         Try
             Dim json_value = CStr(getValueOfKeyFromExcID(excID, If(isBatchThanSingle, "dataopen_batch", "dataopen")))
             If json_value.StartsWith("eval:") Then
-                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, ipsi, coin_base, coin_quote)
+                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, coinKey, coin_base, coin_quote)
                 dicResult.Add("open", json_result)
             Else
-                Dim finalPath = stringSymbolizerByKey(json_value, ipsi, coin_base, coin_quote)
+                Dim finalPath = stringSymbolizerByKey(json_value, coinKey, coin_base, coin_quote)
                 If finalPath = "" Then
                     dicResult.Add("open", "")
                 Else
@@ -462,10 +462,10 @@ L0:
         Try
             Dim json_value = CStr(getValueOfKeyFromExcID(excID, If(isBatchThanSingle, "datahigh_batch", "datahigh")))
             If json_value.StartsWith("eval:") Then
-                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, ipsi, coin_base, coin_quote)
+                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, coinKey, coin_base, coin_quote)
                 dicResult.Add("high", json_result)
             Else
-                Dim finalPath = stringSymbolizerByKey(json_value, ipsi, coin_base, coin_quote)
+                Dim finalPath = stringSymbolizerByKey(json_value, coinKey, coin_base, coin_quote)
                 If finalPath = "" Then
                     dicResult.Add("high", "")
                 Else
@@ -486,10 +486,10 @@ L0:
         Try
             Dim json_value = CStr(getValueOfKeyFromExcID(excID, If(isBatchThanSingle, "datalow_batch", "datalow")))
             If json_value.StartsWith("eval:") Then
-                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, ipsi, coin_base, coin_quote)
+                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, coinKey, coin_base, coin_quote)
                 dicResult.Add("low", json_result)
             Else
-                Dim finalPath = stringSymbolizerByKey(json_value, ipsi, coin_base, coin_quote)
+                Dim finalPath = stringSymbolizerByKey(json_value, coinKey, coin_base, coin_quote)
                 If finalPath = "" Then
                     dicResult.Add("low", "")
                 Else
@@ -510,9 +510,9 @@ L0:
         Try
             Dim finalPath = ""
             If isBatchThanSingle Then
-                finalPath = stringSymbolizerByKey(CStr(getValueOfKeyFromExcID(excID, "datatime_batch")), ipsi, coin_base, coin_quote)
+                finalPath = stringSymbolizerByKey(CStr(getValueOfKeyFromExcID(excID, "datatime_batch")), coinKey, coin_base, coin_quote)
             Else
-                finalPath = stringSymbolizerByKey(CStr(getValueOfKeyFromExcID(excID, "datatime")), ipsi, coin_base, coin_quote)
+                finalPath = stringSymbolizerByKey(CStr(getValueOfKeyFromExcID(excID, "datatime")), coinKey, coin_base, coin_quote)
             End If
             If finalPath <> "" Then
                 ' Time is stored as the raw token text, with no eval or scaling support.
@@ -527,10 +527,10 @@ L0:
         Try
             Dim json_value = CStr(getValueOfKeyFromExcID(excID, If(isBatchThanSingle, "datapercent_batch", "datapercent")))
             If json_value.StartsWith("eval:") Then
-                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, ipsi, coin_base, coin_quote)
+                Dim json_result = ProcessEvalEquation(json_value.Substring(Len("eval:")), obj, coinKey, coin_base, coin_quote)
                 dicResult.Add("percent", json_result)
             Else
-                Dim finalPath = stringSymbolizerByKey(json_value, ipsi, coin_base, coin_quote)
+                Dim finalPath = stringSymbolizerByKey(json_value, coinKey, coin_base, coin_quote)
                 If finalPath <> "" Then
                     Dim percent = obj.SelectTokens(finalPath).First.ToString()
 

@@ -204,7 +204,7 @@ Partial Public Class frmmain
 
     ''' <summary>
     ''' Adds the coin selected in lv to the ticker. The selected item's Name is the key
-    ''' "excid|symbol" and must contain a "|", or tmp(1) below throws.
+    ''' "excid|symbol" and must contain a "|", or keyParts(1) below throws.
     ''' </summary>
     Public Sub ItemAddToTicker(lv As ListView)
         If lv.SelectedItems.Count <= 0 Then Exit Sub
@@ -218,9 +218,9 @@ Partial Public Class frmmain
         End If
 
         Dim coinkey As String = lv.SelectedItems(0).Name
-        Dim tmp() As String = Split(coinkey, "|")
-        Dim excid As String = tmp(0)
-        Dim excsym As String = tmp(1)
+        Dim keyParts() As String = Split(coinkey, "|")
+        Dim excid As String = keyParts(0)
+        Dim excsym As String = keyParts(1)
 
         ' Rows are unique by Tag. Adding a key that is already listed is refused.
         For i = 0 To listTicker.Items.Count - 1
@@ -347,9 +347,9 @@ Partial Public Class frmmain
                     writer.WriteStartElement("item")
                     writer.WriteAttributeString("checked", YesNoConvert(listTicker.Items(i).Checked))
 
-                    Dim tmp() As String = Split(listTicker.Items(i).Tag, "|")
-                    Dim excid As String = tmp(0)
-                    Dim excsym As String = tmp(1)
+                    Dim keyParts() As String = Split(listTicker.Items(i).Tag, "|")
+                    Dim excid As String = keyParts(0)
+                    Dim excsym As String = keyParts(1)
 
                     ' Manual rows also store their user fields as manual_<name> elements.
                     ' "__excid__" is skipped because exchange_id is written for every row.
@@ -451,40 +451,40 @@ Partial Public Class frmmain
                     writer.WriteAttributeString("checked", YesNoConvert(listCond.Items(i).Checked))
                     ' Tag fields: exchange id, symbol, condition type, value and action,
                     ' optionally followed by note and trigger.
-                    Dim tmp() As String = Split(listCond.Items(i).Tag, "|")
+                    Dim tagFields() As String = Split(listCond.Items(i).Tag, "|")
 
                     writer.WriteStartElement("exchange_id")
-                    writer.WriteString(tmp(0))
+                    writer.WriteString(tagFields(0))
                     writer.WriteEndElement()
 
                     writer.WriteStartElement("coin_symbol")
-                    writer.WriteString(tmp(1))
+                    writer.WriteString(tagFields(1))
                     writer.WriteEndElement()
 
                     writer.WriteStartElement("condition_type")
-                    writer.WriteString(tmp(2))
+                    writer.WriteString(tagFields(2))
                     writer.WriteEndElement()
 
                     writer.WriteStartElement("condition_value")
-                    writer.WriteString(tmp(3))
+                    writer.WriteString(tagFields(3))
                     writer.WriteEndElement()
 
                     writer.WriteStartElement("condition_action")
-                    writer.WriteString(tmp(4))
+                    writer.WriteString(tagFields(4))
                     writer.WriteEndElement()
 
-                    If tmp.Length >= 6 Then
+                    If tagFields.Length >= 6 Then
                         writer.WriteStartElement("alarm_note")
-                        writer.WriteString(tmp(5))
+                        writer.WriteString(tagFields(5))
                         writer.WriteEndElement()
 
                         writer.WriteStartElement("alarm_trigger")
-                        writer.WriteString(tmp(6))
+                        writer.WriteString(tagFields(6))
                         writer.WriteEndElement()
 
                         ' As a side effect, saving refreshes the row's tooltip from the trigger
                         ' field.
-                        listCond.Items(i).ToolTipText = modLanguage.getLang("TextTrigger", "Trigger") & ": " & tmp(6)
+                        listCond.Items(i).ToolTipText = modLanguage.getLang("TextTrigger", "Trigger") & ": " & tagFields(6)
                     End If
                     writer.WriteEndElement()
                 End If

@@ -169,8 +169,8 @@ Partial Public Class frmmain
 
             Dim curID = listCoinCond.SelectedItems.Item(0).Tag.ToString()
             Dim sp = Split(curID, "|")
-            Dim coinName As String = sp(0)
-            Dim excName As String = sp(1)
+            Dim excID As String = sp(0)
+            Dim coinSymbol As String = sp(1)
 
             If existCurrentKey(curID) = False Then
                 MsgBox(getLang("MsgInvalidItemForAlarm", "This is an invalid item. You cannot make an alarm with it."), MsgBoxStyle.Exclamation)
@@ -185,15 +185,15 @@ Partial Public Class frmmain
                 If cboCondPre.SelectedIndex >= 12 AndAlso cboCondPre.SelectedIndex <= 15 Then 'change and percentage
                     For Each eachItem As ListViewItem In listTicker.Items
                         If eachItem.Tag = curID Then
-                            Dim dm = eachItem.SubItems(13).Tag.ToString.Split("|")
-                            If dm IsNot Nothing Then
-                                If dm.Length = 2 Then
+                            Dim changeAndPercent = eachItem.SubItems(13).Tag.ToString.Split("|")
+                            If changeAndPercent IsNot Nothing Then
+                                If changeAndPercent.Length = 2 Then
                                     If cboCondPre.SelectedIndex >= 12 AndAlso cboCondPre.SelectedIndex <= 13 Then 'percentage
-                                        If Decimal.Parse(dm(1)) = 0 Then
+                                        If Decimal.Parse(changeAndPercent(1)) = 0 Then
                                             If MsgBox(getLang("MsgAlarmPercentMayNotAvailable", "The prcentile change may not be available in this exchange. Are you sure to proceed?"), MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
                                         End If
                                     ElseIf cboCondPre.SelectedIndex >= 14 AndAlso cboCondPre.SelectedIndex <= 15 Then 'change
-                                        If Decimal.Parse(dm(0)) = 0 Then
+                                        If Decimal.Parse(changeAndPercent(0)) = 0 Then
                                             If MsgBox(getLang("MsgAlarmPriceChangeMayNotAvailable", "The price change may not be available in this exchange. Are you sure to proceed?"), MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
                                         End If
                                     End If
@@ -214,39 +214,39 @@ Partial Public Class frmmain
                 cycleStack = 0
             End If
 
-            Dim tempCoinKey As String = ""
+            Dim imageKey As String = ""
 
             ' Icon lookup order: exchange-specific user icon, coin-base user icon, per-key
             ' override, coin-base icon, then default. The two user-icon branches set picCoin and
-            ' leave tempCoinKey empty, so the new row gets no image key.
-            If imageKeys.ContainsKey("usericon_" & excName.ToLower & "@" & coinName) Then
-                picCoin.Image = imgCoins.Images("usericon_" & excName.ToLower & "@" & coinName)
-            ElseIf imageKeys.ContainsKey("usericon_" & getCoinBaseByKey(curID).ToLower & "@" & coinName) Then
-                picCoin.Image = imgCoins.Images("usericon_" & getCoinBaseByKey(curID).ToLower & "@" & coinName)
+            ' leave imageKey empty, so the new row gets no image key.
+            If imageKeys.ContainsKey("usericon_" & coinSymbol.ToLower & "@" & excID) Then
+                picCoin.Image = imgCoins.Images("usericon_" & coinSymbol.ToLower & "@" & excID)
+            ElseIf imageKeys.ContainsKey("usericon_" & getCoinBaseByKey(curID).ToLower & "@" & excID) Then
+                picCoin.Image = imgCoins.Images("usericon_" & getCoinBaseByKey(curID).ToLower & "@" & excID)
             ElseIf imageKeys.ContainsKey("coin_override_" & curID.ToLower) Then
-                tempCoinKey = "coin_override_" & curID.ToLower
+                imageKey = "coin_override_" & curID.ToLower
             Else
                 If getCoinBaseByKey(curID) <> "" Then
                     If imageKeys.ContainsKey("coin_" & getCoinBaseByKey(curID).ToLower) Then
-                        tempCoinKey = "coin_" & getCoinBaseByKey(curID).ToLower
+                        imageKey = "coin_" & getCoinBaseByKey(curID).ToLower
                     Else
-                        tempCoinKey = "coin_default"
+                        imageKey = "coin_default"
                     End If
                 Else
-                    tempCoinKey = "coin_default"
+                    imageKey = "coin_default"
                 End If
 
             End If
 
-            listCond.Items.Add(getCoinNameByKey(curID), tempCoinKey)
+            listCond.Items.Add(getCoinNameByKey(curID), imageKey)
             listCond.Items(listCond.Items.Count - 1).SubItems.Add(getExcNameByKey(curID))
             listCond.Items(listCond.Items.Count - 1).SubItems.Add(cboCondPre.Text & " " & Decimal.Parse(txtCondValue.Text) & " → " & cboCondPost.Text)
             listCond.Items(listCond.Items.Count - 1).SubItems.Add(curMessage)
             listCond.Items(listCond.Items.Count - 1).Checked = True
-            ' The tag is pipe-joined, and curID already holds "coin|exchange", so it has seven
-            ' fields: coin, exchange, condition index, value, action index, message, state. For
+            ' The tag is pipe-joined, and curID already holds "excid|symbol", so it has seven
+            ' fields: exchange, symbol, condition index, value, action index, message, state. For
             ' example, a condition at index 2 with value 100.5 and action index 1 gives
-            ' "coin|exc|2|100.5|1|msg|on".
+            ' "exc|sym|2|100.5|1|msg|on".
             listCond.Items(listCond.Items.Count - 1).Tag = curID & "|" & cboCondPre.SelectedIndex & "|" & Decimal.Parse(txtCondValue.Text) & "|" & cboCondPost.SelectedIndex & "|" & Trim(txtMessage.Text) & "|" & "on"
             listCond.Items(listCond.Items.Count - 1).ToolTipText = getLang("TextTrigger", "Trigger") & ": " & "on"
             txtMessage.Text = ""
@@ -332,8 +332,8 @@ Partial Public Class frmmain
         If listCoinCond.SelectedItems.Count > 0 Then
             Dim curID = listCoinCond.SelectedItems.Item(0).Tag.ToString()
             Dim sp = Split(curID, "|")
-            Dim curName As String = sp(0)
-            Dim curExc As String = sp(1)
+            Dim curExcID As String = sp(0)
+            Dim curSymbol As String = sp(1)
             labCondCoin.Text = getCoinNameByKey(curID) & " (" & getExcNameByKey(curID) & ")"
             labCondCoin.Tag = curID
 

@@ -171,34 +171,34 @@ Partial Public Class frmmain
                         Dim myValue As Decimal = Decimal.Parse(Decimal.Multiply(curAmount, price))
                         Dim diff As Decimal = Decimal.Parse(Decimal.Subtract(curValue, myValue))
 
-                        Dim diffa As String
+                        Dim diffText As String
                         If chkComma.Checked = True Then
-                            diffa = diff.ToString("N", nfi)
+                            diffText = diff.ToString("N", nfi)
                         Else
-                            diffa = Math.Round(diff, RoundOffAt).ToString
+                            diffText = Math.Round(diff, RoundOffAt).ToString
                         End If
                         ' Same rule as for the value: a diff that rounds to zero is shown
                         ' unrounded.
-                        If Decimal.Parse(diffa) = 0 Then
-                            diffa = diff.ToString()
+                        If Decimal.Parse(diffText) = 0 Then
+                            diffText = diff.ToString()
                         End If
 
-                        If chkTruncateZero.Checked = True Then diffa = GetTruncated(diffa)
+                        If chkTruncateZero.Checked = True Then diffText = GetTruncated(diffText)
 
                         ' The percentage is the current price over the buy price, minus 1, rounded
                         ' to one decimal. For example, 150 / 100 gives 50.0%.
-                        Dim g As Decimal = Decimal.Parse(Math.Round(100 * ((curPrice / price) - 1), 1))
+                        Dim gainPercent As Decimal = Decimal.Parse(Math.Round(100 * ((curPrice / price) - 1), 1))
 
-                        listTicker.SelectedItems(0).SubItems(11).Text = diffa & " " & listTicker.SelectedItems(0).SubItems(5).Text & " (" & g & "%)"
+                        listTicker.SelectedItems(0).SubItems(11).Text = diffText & " " & listTicker.SelectedItems(0).SubItems(5).Text & " (" & gainPercent & "%)"
                         ' The raw diff and percent are kept pipe-separated in the tag, apart from
                         ' the formatted text.
-                        listTicker.SelectedItems(0).SubItems(11).Tag = diff & "|" & g
+                        listTicker.SelectedItems(0).SubItems(11).Tag = diff & "|" & gainPercent
                     Else
                         ' With no amount held, only the percentage move since the buy price is
                         ' shown, and the stored diff is 0.
-                        Dim g As Decimal = Decimal.Parse(Math.Round(100 * ((curPrice / price) - 1), 1))
-                        listTicker.SelectedItems(0).SubItems(11).Text = g & "%"
-                        listTicker.SelectedItems(0).SubItems(11).Tag = "0|" & g
+                        Dim gainPercent As Decimal = Decimal.Parse(Math.Round(100 * ((curPrice / price) - 1), 1))
+                        listTicker.SelectedItems(0).SubItems(11).Text = gainPercent & "%"
+                        listTicker.SelectedItems(0).SubItems(11).Tag = "0|" & gainPercent
                     End If
                 Else
                     listTicker.SelectedItems(0).SubItems(11).Text = "0"
@@ -265,9 +265,9 @@ ErrorHandler:
     Public Function validFileName(ByVal fileName As String) As Boolean
 
         Try
-            Dim invalidFileNames As Char() = Path.GetInvalidPathChars()
-            For Each invalidFileName As Char In invalidFileNames
-                If InStr(fileName, invalidFileName) > 0 Then
+            Dim invalidPathChars As Char() = Path.GetInvalidPathChars()
+            For Each invalidChar As Char In invalidPathChars
+                If InStr(fileName, invalidChar) > 0 Then
                     validFileName = False
                     Exit Function
                 End If
@@ -522,8 +522,8 @@ ErrorHandler:
             Exit Sub
         End If
         Dim curCondIndex As Integer = listCond.SelectedItems(0).Index
-        Dim gotki() As String = Split(listCond.SelectedItems(0).Tag, "|")
-        Dim coinkey As String = gotki(0) & "|" & gotki(1)
+        Dim condFields() As String = Split(listCond.SelectedItems(0).Tag, "|")
+        Dim coinkey As String = condFields(0) & "|" & condFields(1)
         panCondEditor.BackColor = Color.AntiqueWhite
         btnCondMake.Enabled = False
         btnCondMake.Visible = False
@@ -539,10 +539,10 @@ ErrorHandler:
         listCond.Enabled = False
         btnRemoveCond.Enabled = False
 
-        cboCondPre.SelectedIndex = Val(gotki(2))
-        cboCondPost.SelectedIndex = Val(gotki(4))
-        txtCondValue.Text = gotki(3)
-        txtMessage.Text = gotki(5)
+        cboCondPre.SelectedIndex = Val(condFields(2))
+        cboCondPost.SelectedIndex = Val(condFields(4))
+        txtCondValue.Text = condFields(3)
+        txtMessage.Text = condFields(5)
 
         labCondCoin.Text = getCoinNameByKey(coinkey) & " (" & getExcNameByKey(coinkey) & ")"
         ' The coin key is kept on the label for use once the edit is completed.

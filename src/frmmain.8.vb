@@ -50,16 +50,16 @@ Partial Public Class frmmain
                 If cboCondPre.SelectedIndex >= 12 And cboCondPre.SelectedIndex <= 15 Then
                     For Each itemL As ListViewItem In listTicker.Items
                         If itemL.Tag = curTargetKey Then
-                            Dim arrA = itemL.SubItems.Item(13).Tag.ToString.Split("|"c)
-                            If arrA IsNot Nothing AndAlso arrA.Length = 2 Then
+                            Dim changeParts = itemL.SubItems.Item(13).Tag.ToString.Split("|"c)
+                            If changeParts IsNot Nothing AndAlso changeParts.Length = 2 Then
                                 If cboCondPre.SelectedIndex >= 12 And cboCondPre.SelectedIndex <= 13 Then
-                                    If Decimal.Parse(arrA(1)) = 0 Then
+                                    If Decimal.Parse(changeParts(1)) = 0 Then
                                         If MsgBox(getLang("MsgAlarmPercentMayNotAvailable", "The prcentile change may not be available in this exchange. Are you sure to proceed?"), MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
                                             Exit Sub
                                         End If
                                     End If
                                 ElseIf cboCondPre.SelectedIndex >= 14 And cboCondPre.SelectedIndex <= 15 Then
-                                    If Decimal.Parse(arrA(0)) = 0 Then
+                                    If Decimal.Parse(changeParts(0)) = 0 Then
                                         If MsgBox(getLang("MsgAlarmPriceChangeMayNotAvailable", "The price change may not be available in this exchange. Are you sure to proceed?"), MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
                                             Exit Sub
                                         End If
@@ -262,8 +262,8 @@ Partial Public Class frmmain
     Private Sub btnSetAPIKey_Click(sender As Object, e As EventArgs) Handles btnSetAPIKey.Click
         If listTicker.SelectedItems.Count = 1 Then
             Dim keyTargetKey As String = listTicker.SelectedItems(0).Tag.ToString
-            Dim targetKey = Split(keyTargetKey, "|")
-            Dim targetExchangeKey As String = targetKey(0)
+            Dim keyParts = Split(keyTargetKey, "|")
+            Dim targetExchangeKey As String = keyParts(0)
             If targetExchangeKey <> "" Then
                 panDialogSetAPIKey.Visible = True
                 panDialogSetAPIKey.Top = Me.Height / 2 - panDialogSetAPIKey.Height * 2
