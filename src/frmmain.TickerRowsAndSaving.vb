@@ -397,15 +397,10 @@ Partial Public Class frmmain
             writer.WriteEndDocument()
             End Using
 
-            Try
-                ' If the copy fails, the outer Catch reports it. The old list stays, and the .tmp
-                ' file is removed on the next save.
-                System.IO.File.Copy(Path.Combine(dirPref(), fname & ".tmp"), Path.Combine(dirPref(), fname), True)
-                System.IO.File.Delete(Path.Combine(dirPref(), fname & ".tmp"))
-            Catch ex As Exception
-                Throw
-
-            End Try
+            ' If the copy fails, the Catch below reports it. The old list stays, and the .tmp file
+            ' is removed on the next save.
+            System.IO.File.Copy(Path.Combine(dirPref(), fname & ".tmp"), Path.Combine(dirPref(), fname), True)
+            System.IO.File.Delete(Path.Combine(dirPref(), fname & ".tmp"))
 
         Catch e As Exception
 
@@ -493,13 +488,8 @@ Partial Public Class frmmain
             writer.WriteEndDocument()
             End Using
 
-            Try
-                System.IO.File.Copy(Path.Combine(dirPref(), "conditional.list.tmp"), Path.Combine(dirPref(), "conditional.list"), True)
-                System.IO.File.Delete(Path.Combine(dirPref(), "conditional.list.tmp"))
-            Catch ex As Exception
-                Throw
-
-            End Try
+            System.IO.File.Copy(Path.Combine(dirPref(), "conditional.list.tmp"), Path.Combine(dirPref(), "conditional.list"), True)
+            System.IO.File.Delete(Path.Combine(dirPref(), "conditional.list.tmp"))
         Catch e As Exception
             printLog("[Exception] Error on writing conditional list, msg=" & e.ToString, False)
             MsgBox("Cannot replace conditional list data. You may lose your list if ignored. Please try again.", MsgBoxStyle.Critical)
